@@ -20,7 +20,7 @@ Public Class XmlData
     End Function
 
     Public Function Table1XmlSchema(xmlFile As String) As DataTable
-        If Not Libs.JS_FileExists(xmlFile) Then Return Nothing
+        If Not Libs.Jx_ExistsFile(xmlFile) Then Return Nothing
         Dim dt As New DataTable
         Try
             ' DataTable.ReadXml needs an inline schema, so files written without WriteSchema fail
@@ -51,7 +51,7 @@ Public Class XmlData
             sbTmp.AppendLine(tmp)
             ' A missing file is looked up under the application's Temp folder instead. If that
             ' folder is missing, the write throws and False is returned.
-            If Not Libs.JS_FileExists(xmlFile) Then
+            If Not Libs.Jx_ExistsFile(xmlFile) Then
                 Dim tmpFName = $"{My.Application.Info.DirectoryPath}\Temp\"
                 xmlFile = tmpFName & xmlFile
             End If
