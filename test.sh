@@ -3,4 +3,5 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+bash stubs/start.sh
 dotnet test Fennorex.sln

@@ -1,0 +1,115 @@
+Imports System.Data.SqlClient
+
+''' <summary>
+''' Truy cập cơ sở dữ liệu của khách hàng (SQL Server) qua System.Data.SqlClient: kết nối lấy từ dòng CustomerID
+''' trong DalreLin.Info.xml bên cạnh chương trình.
+''' </summary>
+Public Class SqlSvr
+#Region " Declare "
+    Public Property Svr As New SvrInfo
+    Public Property SqlCmdType As CommandType = CommandType.StoredProcedure
+    Public Property SqlText As String = ""
+    Private Property CnStr As String = ""
+    Private ReadOnly Paras As New List(Of KeyValuePair(Of String, Object))
+    Private _CustomerID As String = ""
+    ''' <summary>Đặt CustomerID thì lấy kết nối, AppCode, LivePath từ dòng của khách hàng đó.</summary>
+    Public Property CustomerID As String
+        Get
+            Return _CustomerID
+        End Get
+        Set(value As String)
+            _CustomerID = value
+            Dim rd = InfoRow(value)
+            CnStr = CnStrGet(rd, "", 15)
+            If rd Is Nothing Then Return
+            Svr.AppCode = Libs.Jx_IsNull(rd("AppCode"), "")
+            Svr.LivePath = Libs.Jx_IsNull(rd("LivePath"), "")
+        End Set
+    End Property
+#End Region
+#Region " Tham số "
+    Public Sub SqlParaClear()
+        Paras.Clear()
+    End Sub
+    Public Sub SqlParaAdd(name As String, value As Object)
+        Paras.Add(New KeyValuePair(Of String, Object)(name, If(value, DBNull.Value)))
+    End Sub
+#End Region
+#Region " Thực thi "
+    ''' <summary>Luôn trả về một bảng; bảng rỗng khi lệnh lỗi.</summary>
+    Public Function ReturnDataTable() As DataTable
+        Dim dt As New DataTable
+        Try
+            Using cn As New SqlConnection(CnStr), cmd = CmdNew(cn), da As New SqlDataAdapter(cmd)
+                da.Fill(dt)
+            End Using
+        Catch ex As Exception
+            ExShow(ex)
+            Return New DataTable
+        End Try
+        Return dt
+    End Function
+    ''' <summary>Chạy lệnh trong một giao dịch: lỗi thì rollback và trả về False.</summary>
+    Public Function ExecNonTrans() As Boolean
+        Try
+            Using cn As New SqlConnection(CnStr)
+                cn.Open()
+                Using tr = cn.BeginTransaction(), cmd = CmdNew(cn)
+                    cmd.Transaction = tr
+                    Try
+                        cmd.ExecuteNonQuery()
+                        tr.Commit()
+                    Catch
+                        tr.Rollback()
+                        Throw
+                    End Try
+                End Using
+            End Using
+        Catch ex As Exception
+            ExShow(ex)
+            Return False
+        End Try
+        Return True
+    End Function
+#End Region
+#Region " Function support "
+    Private Function CmdNew(cn As SqlConnection) As SqlCommand
+        Dim cmd As New SqlCommand(SqlText, cn) With {.CommandType = SqlCmdType}
+        For Each p In Paras
+            cmd.Parameters.AddWithValue(p.Key, p.Value)
+        Next
+        Return cmd
+    End Function
+    Friend Sub ExShow(ex As Exception)
+        If Svr.IsShowEx Then MsgBox(ex.Message, MsgBoxStyle.Critical)
+    End Sub
+    ''' <summary>Dòng của khách hàng trong DalreLin.Info.xml, Nothing khi không có.</summary>
+    Friend Shared Function InfoRow(customerID As String) As DataRow
+        Dim dt = New XmlData().Table1XmlSchema($"{My.Application.Info.DirectoryPath}\DalreLin.Info.xml")
+        If dt Is Nothing OrElse Not dt.Columns.Contains("CustomerID") Then Return Nothing
+        Return dt.AsEnumerable.FirstOrDefault(Function(r) customerID.Equals(r("CustomerID")))
+    End Function
+    ''' <summary>Chuỗi kết nối từ dòng khách hàng; database rỗng thì lấy cột Database của dòng.</summary>
+    Friend Shared Function CnStrGet(rd As DataRow, database As String, timeout As Integer) As String
+        If rd Is Nothing Then Return ""
+        Dim cs As New SqlConnectionStringBuilder With {
+            .DataSource = Libs.Jx_IsNull(rd("Server"), ""),
+            .InitialCatalog = If(database = "", Libs.Jx_IsNull(rd("Database"), ""), database),
+            .UserID = Libs.Jx_IsNull(rd("UserID"), ""),
+            .Password = Libs.Jx_IsNull(rd("Password"), ""),
+            .ConnectTimeout = timeout}
+        Return cs.ConnectionString
+    End Function
+#End Region
+End Class
+
+''' <summary>Thông tin máy chủ và phiên bản chương trình dùng chung.</summary>
+Public Class SvrInfo
+    Public Property LivePath As String = ""
+    Public Property LiveDate As Date
+    Public Property AppDate As Date
+    Public Property AppCode As String = ""
+    Public Property WebLink As String = ""
+    Public Property IsShowEx As Boolean = True
+    Public Property IsCfgSave As Boolean = True
+End Class
