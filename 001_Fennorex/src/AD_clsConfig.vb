@@ -41,12 +41,12 @@ Public Class AD_clsConfig
         ' Zero or duplicate matches leave every property unchanged. Reads ListData as last loaded
         ' without reloading.
         If x.Count = 1 Then
-            CustomerID = x.AsDataView()(0)("CustomerID")
-            LoginID = x.AsDataView()(0)("LoginID")
-            AppCode = SV.Libs.Jx_IsNull(x.AsDataView()(0)("AppCode"), "")
-            AppTitle = SV.Libs.Jx_IsNull(x.AsDataView()(0)("AppTitle"), "")
-            SkinName = SV.Libs.Jx_IsNull(x.AsDataView()(0)("SkinName"), "")
-            BranchID = SV.Libs.Jx_IsNull(x.AsDataView()(0)("BranchID"), "")
+            CustomerID = x.First()("CustomerID")
+            LoginID = x.First()("LoginID")
+            AppCode = SV.Libs.Jx_IsNull(x.First()("AppCode"), "")
+            AppTitle = SV.Libs.Jx_IsNull(x.First()("AppTitle"), "")
+            SkinName = SV.Libs.Jx_IsNull(x.First()("SkinName"), "")
+            BranchID = SV.Libs.Jx_IsNull(x.First()("BranchID"), "")
         End If
     End Sub
     Public Sub ListLoad()

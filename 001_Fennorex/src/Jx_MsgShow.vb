@@ -71,17 +71,17 @@ Public Class Jx_MsgShow
                 Me.lblInfo.Text &= vbCrLf & "Web: www.alphasoft.example - Email: info@alphasoft.example"
                 ' Image.FromFile throws if the logo file is missing from the application folder,
                 ' and keeps the file locked while the image lives.
-                Me.picLogo.Image = Image.FromFile(String.Format("{0}\Dalrelin1.png", My.Application.Info.DirectoryPath))
+                Me.picLogo.Image = Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "Dalrelin1.png"))
             Case "JSX", "Lanvabex"
                 Me.lblInfo.Text = "CÔNG TY TNHH MTV CÔNG NGHỆ BETA"
                 Me.lblInfo.Text &= vbCrLf & "Số 2 đường Mẫu, P.Mẫu, Tp.HCM"
                 Me.lblInfo.Text &= vbCrLf & "Web: www.betatech.example - Email: info@betatech.example"
-                Me.picLogo.Image = Image.FromFile(String.Format("{0}\Dalrelin2.png", My.Application.Info.DirectoryPath))
+                Me.picLogo.Image = Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "Dalrelin2.png"))
             Case "DEV", "SymeRio"
                 Me.lblInfo.Text = "CÔNG TY SẢN XUẤT PHẦN MỀM GAMMA"
                 Me.lblInfo.Text &= vbCrLf & "Số 2 đường Mẫu, P.Mẫu, Tp.HCM"
                 Me.lblInfo.Text &= vbCrLf & "Web: www.gammasoft.example - Email: info@gammasoft.example"
-                Me.picLogo.Image = Image.FromFile(String.Format("{0}\Dalrelin3.png", My.Application.Info.DirectoryPath))
+                Me.picLogo.Image = Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "Dalrelin3.png"))
         End Select
 
         Select Case Me._Button
