@@ -35,7 +35,7 @@ Public Module Jx_Funs
         End Using
     End Function
     ''' <summary>
-    ''' Thông báo nhỏ ở góc màn hình, tự đóng sau vài giây.
+    ''' Thông báo nhỏ ở góc màn hình, tự đóng sau vài giây; ghi vào bảng thông báo của cửa sổ chính.
     ''' </summary>
     Public Sub Jx_ShowAlert(owner As Form, msg As String, caption As String)
         Dim F As New Form With {.Text = caption, .FormBorderStyle = FormBorderStyle.FixedToolWindow, .ShowInTaskbar = False,
@@ -50,6 +50,7 @@ Public Module Jx_Funs
                            End Sub
         F.Show(owner)
         T.Start()
+        Application.OpenForms.OfType(Of Jx_MenuMain).FirstOrDefault?.ucNotifications.MsgAdd(msg, owner.Text, Jx_LoginID)
     End Sub
 #End Region
 #Region " Kiểm tra nhập liệu "

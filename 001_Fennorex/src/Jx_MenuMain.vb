@@ -4,14 +4,20 @@
 Public Class Jx_MenuMain
     Inherits DevExpress.XtraEditors.XtraForm
     Private WithEvents mnuMain As New MenuStrip
+    Friend WithEvents ucNotifications As New AD_ucNotifications With {.Dock = DockStyle.Top, .Height = 250}
+    Friend WithEvents ucOnline As New AD_ucOnline With {.Dock = DockStyle.Fill}
     ''' <summary>Các dòng menu của người đăng nhập (MenuID, MenuText, ParentID, FormName).</summary>
     Public Property MenuData As New DataTable
 
     Public Sub New()
         IsMdiContainer = True
         WindowState = FormWindowState.Maximized
+        Bounds = Screen.PrimaryScreen.WorkingArea
         MainMenuStrip = mnuMain
-        Controls.Add(mnuMain)
+        ' Thông báo và người dùng trực tuyến nằm bên phải vùng màn hình.
+        Dim pnlRight As New Panel With {.Dock = DockStyle.Right, .Width = 420}
+        pnlRight.Controls.AddRange({ucOnline, ucNotifications})
+        Controls.AddRange({pnlRight, mnuMain})
     End Sub
 
 #Region " Menu "
@@ -88,6 +94,8 @@ Public Class Jx_MenuMain
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles Me.Load
         Text = $"{Jx_Svr.CustomerID} - {Jx_LoginID} - {Jx_BranchID} - {Jx_CurrentDate.ToShortDateString}"
         MenuLoad()
+        ucNotifications.LoadUC()
+        ucNotifications.MsgAdd($"Đăng nhập: {Jx_LoginID}", Text, "")
         AD_Logs(New Jx_Logs With {.MenuID = "Login", .Action = "Login", .EntryID = Jx_LoginID})
     End Sub
 End Class

@@ -55,3 +55,22 @@ Public Module TestKit
         End With
     End Function
 End Module
+Public Module TestUI
+    ''' <summary>Clicks a button of an action bar (btnAdd, btnEdit, btnSave, btnUndo, btnPrint ...).</summary>
+    Public Sub Press(bar As Jx_ActionBar, button As String)
+        CType(GetType(Jx_ActionBar).GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(bar), Button).PerformClick()
+    End Sub
+    ''' <summary>The main window, shown, with the signed-in login's menu and panels.</summary>
+    Public Function MainShow() As Jx_MenuMain
+        For Each old In Application.OpenForms.OfType(Of Jx_MenuMain).ToList
+            old.Close()
+        Next
+        Dim M As New Jx_MenuMain
+        M.Show()
+        Application.DoEvents()
+        Return M
+    End Function
+    Public Function MenuOpen(M As Jx_MenuMain, menuID As String) As Form
+        Return M.Jx_MenuMdi(New Jx_MenuAllow With {.ParaFR = New Jx_ParaList With {.MenuID = menuID}})
+    End Function
+End Module
