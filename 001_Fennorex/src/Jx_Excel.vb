@@ -75,7 +75,9 @@ Public Class Jx_Excel
                     Dim rows As New List(Of Object())
                     While reader.Read()
                         Dim values(reader.FieldCount - 1) As Object
-                        reader.GetValues(values)
+                        For i As Integer = 0 To values.Length - 1
+                            values(i) = reader.GetValue(i)
+                        Next
                         rows.Add(values)
                     End While
                     result.Add(New KeyValuePair(Of String, List(Of Object()))(reader.Name, rows))

@@ -52,7 +52,7 @@ Public Class Jx_ExcelImport
         If dt.Rows.Count <= 0 Then Exit Sub
         'Build Excel Link
         ExcelLink = Jx_Common.Jx_Svr.Svr.WebLink & dt.Rows(0).Item("HashCode")
-        ExcelPath = String.Format("{0}\Temp\{1}", My.Application.Info.DirectoryPath, dt.Rows(0).Item("ExcelName"))
+        ExcelPath = IO.Path.Combine(My.Application.Info.DirectoryPath, "Temp", dt.Rows(0).Item("ExcelName"))
         If Not SV.Libs.Jx_ExistsFolder(ExcelPath) Then
             Dim fil As New IO.DirectoryInfo(ExcelPath)
             My.Computer.FileSystem.CreateDirectory(fil.Parent.FullName)
