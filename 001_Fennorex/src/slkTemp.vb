@@ -72,6 +72,7 @@ Public Class slkTemp
 		End If
 
 		DataGet()
+		DataSet(Jx_dtObject)
 
 		If (Search Is Nothing) = False Then
 			Search.IsRefresh = True

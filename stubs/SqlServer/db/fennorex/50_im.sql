@@ -38,7 +38,7 @@ CREATE FUNCTION dbo.IM_spViewAvg_Del(branchid text, period1id text, period2id te
 
 -- Giá bình quân mỗi vật tư của chi nhánh = (tồn đầu + nhập PN, II trong kỳ) / số lượng tương ứng; áp cho
 -- phiếu xuất PX trong kỳ, và cho phiếu nhập nội bộ II khi issetii. Còn số lượng 0 mà còn giá trị thì lập
--- phiếu vét kho CB ngày cuối kỳ.
+-- phiếu vét kho CB ngày cuối kỳ. Xuất quá số tồn (xuất âm kho) thì báo lỗi, không tính.
 CREATE FUNCTION dbo.IM_spViewAvg_Run(branchid text, period1id text, period2id text, date1 date, date2 date, islotavg boolean,
     issetii boolean, menuid text, userroles int, loginid text) RETURNS void LANGUAGE plpgsql AS $$
 DECLARE r record; avg numeric; rest numeric;
@@ -48,11 +48,15 @@ BEGIN
             sum(CASE WHEN v.VoucherDate < $4 THEN (CASE WHEN v.VoucherType = 'PX' THEN -1 ELSE 1 END) * l.Qty
                      WHEN v.VoucherType IN ('PN', 'II') THEN l.Qty ELSE 0 END) AS InQty,
             sum(CASE WHEN v.VoucherDate < $4 THEN (CASE WHEN v.VoucherType = 'PX' THEN -1 ELSE 1 END) * l.Amount
-                     WHEN v.VoucherType IN ('PN', 'II', 'CB') THEN l.Amount ELSE 0 END) AS InAmount
+                     WHEN v.VoucherType IN ('PN', 'II', 'CB') THEN l.Amount ELSE 0 END) AS InAmount,
+            sum(CASE WHEN v.VoucherDate >= $4 AND v.VoucherType = 'PX' THEN l.Qty ELSE 0 END) AS OutQty
         FROM dbo.IM_tblVoucher v JOIN dbo.IM_tblVoucherLine l ON l.VoucherID = v.VoucherID
         WHERE v.VoucherDate <= $5 AND ($1 = '' OR v.BranchID = $1)
         GROUP BY v.BranchID, l.ItemID
     LOOP
+        IF r.OutQty > r.InQty THEN
+            RAISE EXCEPTION 'Xuất âm kho: chi nhánh %, vật tư %, tồn %, xuất %', r.BranchID, r.ItemID, r.InQty, r.OutQty;
+        END IF;
         IF r.InQty = 0 THEN CONTINUE; END IF;
         avg := round(r.InAmount / r.InQty, 4);
         UPDATE dbo.IM_tblVoucherLine l SET UnitCost = avg, Amount = round(l.Qty * avg, 2)
