@@ -117,6 +117,12 @@ Public Class Jx_ActionBar
     End Sub
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         RaiseEvent ClickPrint(Me, e)
+        ' Xem/In: báo cáo của màn hình (ParaFR.RptListID, chưa có thì MenuID) với bản sao quyền của form.
+        Dim F As Jx_Form = TryCast(FindForm(), Jx_Form)
+        If F Is Nothing Then Exit Sub
+        Dim P As New FR_frmPreview With {.MenuAllow = F.MenuAllow.Clone, .MdiParent = F.MdiParent}
+        If P.MenuAllow.ParaFR.RptListID.Equals("") Then P.MenuAllow.ParaFR.RptListID = P.MenuAllow.ParaFR.MenuID
+        P.Show()
     End Sub
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         ' Form quyết định có đóng hay không (Jx_Form.CanClose).

@@ -72,6 +72,69 @@ Public Class SqlSvr
         Return True
     End Function
 #End Region
+#Region " Excel Pivot "
+    ''' <summary>
+    ''' Dữ liệu của fileXls ("Thủ tục;@Tên=Giá trị;...": thủ tục chạy với các tham số đó) vào sổ Excel mới fileOut:
+    ''' trang "Data" có tiêu đề title và bảng dữ liệu, trang tab có bảng Pivot menuID (cột chữ đầu tiên làm hàng,
+    ''' các cột số cộng tổng). isOpen: mở file sau khi lưu.
+    ''' </summary>
+    Public Function ExcelPivotAdd(fileXls As String, tab As String, title As String, fileOut As String, isOpen As Boolean, menuID As String) As Boolean
+        Dim dt = PivotData(fileXls)
+        If dt.Columns.Count = 0 Then Return False
+        Using wb As New ClosedXML.Excel.XLWorkbook
+            Dim ws = wb.Worksheets.Add("Data")
+            Dim tb = PivotPut(ws, dt, title)
+            Dim name = Text.RegularExpressions.Regex.Replace(tab, "[\\/\*\?:\[\]]", "_")
+            Dim wp = wb.Worksheets.Add(If(name.Length > 31, name.Substring(0, 31), If(name = "", "Pivot", name)), 1)
+            wp.Cell(1, 1).Value = title
+            Dim pt = wp.PivotTables.Add(If(menuID = "", "Pivot", menuID), wp.Cell(3, 1), tb)
+            Dim col = dt.Columns.Cast(Of DataColumn)
+            Dim rowCol = col.FirstOrDefault(Function(c) c.DataType Is GetType(String))
+            If rowCol IsNot Nothing Then pt.RowLabels.Add(rowCol.ColumnName)
+            For Each c In col.Where(Function(x) {GetType(Decimal), GetType(Double), GetType(Integer), GetType(Long)}.Contains(x.DataType))
+                pt.Values.Add(c.ColumnName).SetSummaryFormula(ClosedXML.Excel.XLPivotSummary.Sum)
+            Next
+            wb.SaveAs(fileOut)
+        End Using
+        If isOpen Then Libs.Jx_OpenFile(fileOut)
+        Return True
+    End Function
+    ''' <summary>Dữ liệu của fileXls vào trang "Data" (thay nội dung cũ) của sổ Pivot mẫu fileOut, lưu rồi mở.</summary>
+    Public Function ExcelPivotOpen(fileOut As String, fileXls As String, title As String) As Boolean
+        Dim dt = PivotData(fileXls)
+        If dt.Columns.Count = 0 Then Return False
+        Using wb As New ClosedXML.Excel.XLWorkbook(fileOut)
+            Dim ws As ClosedXML.Excel.IXLWorksheet = Nothing
+            If wb.TryGetWorksheet("Data", ws) Then
+                For Each t In ws.Tables.ToList
+                    ws.Tables.Remove(t.Name)
+                Next
+                ws.Clear()
+            Else
+                ws = wb.Worksheets.Add("Data")
+            End If
+            PivotPut(ws, dt, title)
+            wb.Save()
+        End Using
+        Return Libs.Jx_OpenFile(fileOut)
+    End Function
+    Private Function PivotData(fileXls As String) As DataTable
+        Dim a = fileXls.Split(";"c)
+        SqlCmdType = CommandType.StoredProcedure
+        SqlText = a(0)
+        SqlParaClear()
+        For Each p In a.Skip(1)
+            Dim i = p.IndexOf("="c)
+            SqlParaAdd(p.Substring(0, i), p.Substring(i + 1))
+        Next
+        Return ReturnDataTable()
+    End Function
+    Private Function PivotPut(ws As ClosedXML.Excel.IXLWorksheet, dt As DataTable, title As String) As ClosedXML.Excel.IXLTable
+        ws.Cell(1, 1).Value = title
+        Dim tb = ws.Cell(3, 1).InsertTable(dt, "Data", True)
+        Return tb
+    End Function
+#End Region
 #Region " Function support "
     Private Function CmdNew(cn As SqlConnection) As SqlCommand
         Dim cmd As New SqlCommand(SqlText, cn) With {.CommandType = SqlCmdType}
