@@ -60,12 +60,13 @@ Public Module TestUI
     Public Sub Press(bar As Jx_ActionBar, button As String)
         CType(GetType(Jx_ActionBar).GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(bar), Button).PerformClick()
     End Sub
-    ''' <summary>The main window, shown, with the signed-in login's menu and panels.</summary>
+    ''' <summary>The main window (the program's default instance), shown, with the login's menu and panels.</summary>
     Public Function MainShow() As Jx_MenuMain
         For Each old In Application.OpenForms.OfType(Of Jx_MenuMain).ToList
             old.Close()
         Next
-        Dim M As New Jx_MenuMain
+        Fennorex.My.MyProject.Forms.Jx_MenuMain = Nothing
+        Dim M = Fennorex.My.MyProject.Forms.Jx_MenuMain
         M.Show()
         Application.DoEvents()
         Return M
