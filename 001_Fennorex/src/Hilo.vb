@@ -226,8 +226,8 @@ Public Class Hilo_Push
                 ' Data is taken to be a one-element array. Its indented text "[\r\n {...}\r\n]" is
                 ' stripped down to the single object.
                 Dim dk = rjs.Data.ToString
-                dk = Replace(dk, "[" & vbCrLf, "")
-                dk = Replace(dk, vbCrLf & "]", "")
+                dk = Replace(dk, "[" & Environment.NewLine, "")
+                dk = Replace(dk, Environment.NewLine & "]", "")
                 Dim rjv As New Hilo_InvResult
                 Try
                     ' If parsing fails, rjv keeps empty Fkey and No.
@@ -265,6 +265,7 @@ Public Class Hilo_Push
         rJson = Replace(rJson, "\t\r\n", "")
         rJson = Replace(rJson, "\r\n", "")
         rJson = Replace(rJson, "\t", "")
+        rJson = Replace(rJson, "\n", "")
         Return rJson
     End Function
     Public Function InvGet() As Boolean
@@ -277,8 +278,8 @@ Public Class Hilo_Push
         Dim rjs As Hilo_ApiResult = JsonConvert.DeserializeObject(Of Hilo_ApiResult)(rS)
         If rjs.Success Then
             Dim dk = rjs.Data.ToString
-            dk = Replace(dk, "[" & vbCrLf, "")
-            dk = Replace(dk, vbCrLf & "]", "")
+            dk = Replace(dk, "[" & Environment.NewLine, "")
+            dk = Replace(dk, Environment.NewLine & "]", "")
             Dim rjv As New Hilo_InvResult
             Try
                 rjv = JsonConvert.DeserializeObject(Of Hilo_InvResult)(dk)

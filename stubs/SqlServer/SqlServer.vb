@@ -430,7 +430,7 @@ Public Class TdsClient
                 Using rd = cmd.ExecuteReader()
                     Do
                         If rd.FieldCount > 0 AndAlso rd.GetDataTypeName(0) <> "void" Then
-                            Dim n = ResultSet(rd, body)
+                            Dim n = ResultSet(rd, body, sql)
                             body.Done(If(doneTok = &HFD, &HFD, &HFF), &H11, n)
                             sets += 1
                         End If
@@ -459,7 +459,15 @@ Public Class TdsClient
         Str
     End Enum
 
-    Private Function ResultSet(rd As NpgsqlDataReader, w As TdsWriter) As Integer
+    ''' <summary>
+    ''' PostgreSQL folds unquoted names to lower case; SQL Server keeps them as written. A lower-case column
+    ''' name takes the spelling of the same word in the statement's text, when it has one.
+    ''' </summary>
+    Private Function ResultSet(rd As NpgsqlDataReader, w As TdsWriter, sql As String) As Integer
+        Dim spelling As New Dictionary(Of String, String)
+        For Each m As Match In Regex.Matches(sql, "\w+")
+            If Not spelling.ContainsKey(m.Value.ToLowerInvariant) Then spelling(m.Value.ToLowerInvariant) = m.Value
+        Next
         Dim nc = rd.FieldCount
         Dim kinds(nc - 1) As Col
         For i = 0 To nc - 1
@@ -500,7 +508,8 @@ Public Class TdsClient
                 Case Col.Bin : w.U8(&HA5) : w.U16(&HFFFF)
                 Case Else : w.U8(&HE7) : w.U16(&HFFFF) : w.Bytes(Collation)
             End Select
-            w.BVarChar(rd.GetName(i))
+            Dim name = rd.GetName(i)
+            w.BVarChar(If(spelling.ContainsKey(name), spelling(name), name))
         Next
         For Each row In rows
             w.U8(&HD1)

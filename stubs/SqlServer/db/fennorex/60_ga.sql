@@ -22,8 +22,11 @@ LANGUAGE plpgsql AS $$
 DECLARE t1 text := lower('z' || outputname || '_GA_tmpInvPub1'); t2 text := lower('z' || outputname || '_GA_tmpInvPub2');
 BEGIN
     EXECUTE format('DROP TABLE IF EXISTS dbo.%I, dbo.%I', t1, t2);
-    EXECUTE format('CREATE TABLE dbo.%I AS SELECT i.InvoiceID, i.CusCode, i.CusName, i.CusAddress, i.CusTaxCode, i.CusEmail,
-        i.PaymentMethod, i.CurrencyID, i.VatText, s.BaseBefVat, s.BaseVat, s.BaseBefVat + s.BaseVat AS BaseAftVat
+    -- Tên cột giữ chữ hoa/thường: chương trình thay các thẻ @<tên cột> của mẫu hóa đơn.
+    EXECUTE format('CREATE TABLE dbo.%I AS SELECT i.InvoiceID AS "InvoiceID", i.CusCode AS "CusCode", i.CusName AS "CusName",
+        i.CusAddress AS "CusAddress", i.CusTaxCode AS "CusTaxCode", i.CusEmail AS "CusEmail", i.PaymentMethod AS "PaymentMethod",
+        i.CurrencyID AS "CurrencyID", i.VatText AS "VatText", s.BaseBefVat AS "BaseBefVat", s.BaseVat AS "BaseVat",
+        s.BaseBefVat + s.BaseVat AS "BaseAftVat"
         FROM dbo.GA_tblInvoice i, LATERAL (SELECT sum(l.BaseBefVat) AS BaseBefVat,
             round(sum(l.BaseBefVat) * coalesce(nullif(replace(i.VatText, ''%%'', ''''), '''')::numeric, 0) / 100, 0) AS BaseVat
             FROM dbo.GA_tblInvoiceLine l WHERE l.InvoiceID = i.InvoiceID) s
