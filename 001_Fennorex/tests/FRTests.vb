@@ -111,7 +111,7 @@ Public Class FRPreviewTests
             Click(P, "btnSign")
             Assert.Contains("Kế toán: Lê FRTest", P.Report.PreparedText)
         Finally
-            Scalar("DELETE FROM FR_tblReportSign WHERE RptRowID = @p0 RETURNING 1", "EMHO01")
+            Execute("DELETE FROM FR_tblReportSign WHERE RptRowID = @p0", "EMHO01")
         End Try
     End Sub
 
@@ -127,7 +127,7 @@ Public Class FRPreviewTests
             Click(P, "btnSigned")
             Assert.Contains("Người lập: Nguyễn Văn A (Đã ký: admin", P.Report.PreparedText)
         Finally
-            Scalar("DELETE FROM FR_tblReportSigned WHERE MRowID = @p0 RETURNING 1", "FRDOC1")
+            Execute("DELETE FROM FR_tblReportSigned WHERE MRowID = @p0", "FRDOC1")
         End Try
     End Sub
 
@@ -142,7 +142,7 @@ Public Class FRPreviewTests
             Click(P, "mnuSave")
             Assert.Contains("CÔNG TY FRTEST", P.Report.PreparedText)
         Finally
-            Scalar("UPDATE FR_tblReportUser SET ParaValue = @p0 WHERE ParaID = @p1 RETURNING 1", "CÔNG TY DEMO FENNOREX", "CompanyName")
+            Execute("UPDATE FR_tblReportUser SET ParaValue = @p0 WHERE ParaID = @p1", "CÔNG TY DEMO FENNOREX", "CompanyName")
         End Try
     End Sub
 
@@ -194,14 +194,14 @@ Public Class FRPreviewTests
         Dim n = Count()
         Click(P, "mnuZalo")
         Assert.Equal(n + 1, Count())
-        Scalar("UPDATE AD_tblZalo SET ApiKey = @p0 RETURNING 1", "WRONG")
+        Execute("UPDATE AD_tblZalo SET ApiKey = @p0", "WRONG")
         Try
             Dim Msg = MsgAnswer()
             Click(P, "mnuZalo")
             Assert.Contains("101", Msg())
             Assert.Equal(n + 1, Count())
         Finally
-            Scalar("UPDATE AD_tblZalo SET ApiKey = @p0 RETURNING 1", "DEMOAPIKEY")
+            Execute("UPDATE AD_tblZalo SET ApiKey = @p0", "DEMOAPIKEY")
         End Try
     End Sub
 End Class

@@ -10,17 +10,6 @@ Public Class GATests
     Private Shared Function Saved(column As String) As Object
         Return Scalar($"SELECT {column} FROM GA_tblInvoice WHERE InvoiceID = 'HD0001'")
     End Function
-    Private Shared Function Exec(sql As String, ParamArray pars() As Object) As Boolean
-        With Jx_Svr
-            .SqlCmdType = CommandType.Text
-            .SqlText = sql
-            .SqlParaClear()
-            For i As Integer = 0 To pars.Length - 1
-                .SqlParaAdd($"@p{i}", pars(i))
-            Next
-            Return .ExecNonTrans()
-        End With
-    End Function
 
     <Fact>
     Public Sub InvoiceXmlMapsVatWordsAndProducts()
@@ -44,7 +33,7 @@ Public Class GATests
     <Fact>
     Public Sub PublishSavesNumberAndKeyThenInvGetRefreshes()
         Dim P = Push()
-        Exec("UPDATE GA_tblInvoice SET VanGuiID = NULL, InvNo = NULL WHERE InvoiceID = 'HD0001'")
+        Execute("UPDATE GA_tblInvoice SET VanGuiID = NULL, InvNo = NULL WHERE InvoiceID = 'HD0001'")
         Dim msg = MsgAnswer()
         Assert.True(P.InvPus())
         Assert.StartsWith("Đã phát hành hóa đơn số: 0", msg())
@@ -64,7 +53,7 @@ Public Class GATests
     <Fact>
     Public Sub RefusedPublishShowsTheProvidersMessageAndSavesNothing()
         Dim P = Push()
-        Exec("UPDATE GA_tblInvApi SET Userpass = 'sai'")
+        Execute("UPDATE GA_tblInvApi SET Userpass = 'sai'")
         Try
             P = Push()
             Dim before = Saved("InvNo")
@@ -73,7 +62,7 @@ Public Class GATests
             Assert.StartsWith("Hilo: ", msg())
             Assert.Equal(before, Saved("InvNo"))
         Finally
-            Exec("UPDATE GA_tblInvApi SET Userpass = 'demo@123'")
+            Execute("UPDATE GA_tblInvApi SET Userpass = 'demo@123'")
         End Try
     End Sub
 End Class

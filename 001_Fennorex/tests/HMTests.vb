@@ -2,7 +2,7 @@
 Public Class HMTests
     Implements IDisposable
     Public Sub Dispose() Implements IDisposable.Dispose
-        Scalar("DELETE FROM HM_tblLock RETURNING 1")
+        Execute("DELETE FROM HM_tblLock")
     End Sub
 
     Private Shared Function Steps(F As HM_frmEndingFlow) As Boolean()

@@ -2,18 +2,10 @@
 Public Class IMViewAvgTests
     Implements IDisposable
     Public Sub Dispose() Implements IDisposable.Dispose
-        Exec("DELETE FROM IM_tblVoucher WHERE VoucherID = 'PXTEST'")
+        Execute("DELETE FROM IM_tblVoucher WHERE VoucherID = 'PXTEST'")
         SettingsRestore()
     End Sub
 
-    Private Shared Sub Exec(sql As String)
-        With Jx_Svr
-            .SqlCmdType = CommandType.Text
-            .SqlText = sql
-            .SqlParaClear()
-            .ExecNonTrans()
-        End With
-    End Sub
     Private Shared Function Cost(voucherID As String, itemID As String) As Decimal
         Return CDec(Scalar("SELECT UnitCost FROM IM_tblVoucherLine WHERE VoucherID = @p0 AND ItemID = @p1", voucherID, itemID))
     End Function
@@ -21,8 +13,8 @@ Public Class IMViewAvgTests
     ''' <summary>Runs the screen for branch as a user does; returns its message.</summary>
     Private Shared Function RunAs(branch As String) As String
         SignIn()
-        Exec("UPDATE IM_tblVoucherLine SET UnitCost = 0, Amount = 0 WHERE VoucherID IN ('II0001', 'PX0001', 'PX0002')")
-        Exec("UPDATE IM_tblVoucher SET IsPosted = false WHERE VoucherDate >= '2026-11-01'")
+        Execute("UPDATE IM_tblVoucherLine SET UnitCost = 0, Amount = 0 WHERE VoucherID IN ('II0001', 'PX0001', 'PX0002')")
+        Execute("UPDATE IM_tblVoucher SET IsPosted = false WHERE VoucherDate >= '2026-11-01'")
         Dim MA As New Jx_MenuAllow
         MA.ParaFR.MenuID = "IMVA"
         MA.AllowLoad()
@@ -68,8 +60,8 @@ Public Class IMViewAvgTests
     <Fact>
     Public Sub IssueBeyondStockStopsTheRun()
         SignIn()
-        Exec("INSERT INTO IM_tblVoucher VALUES ('PXTEST', 'CN02', '2026-11-28', 'PX', false)")
-        Exec("INSERT INTO IM_tblVoucherLine VALUES ('PXTEST', 'VT01', 500, 0, 0)")
+        Execute("INSERT INTO IM_tblVoucher VALUES ('PXTEST', 'CN02', '2026-11-28', 'PX', false)")
+        Execute("INSERT INTO IM_tblVoucherLine VALUES ('PXTEST', 'VT01', 500, 0, 0)")
         Assert.Equal("Tính giá gặp lỗi", RunAs("CN02"))
         Assert.False(CBool(Scalar("SELECT IsPosted FROM IM_tblVoucher WHERE VoucherID = 'PX0002'")))
     End Sub

@@ -106,26 +106,17 @@ Public Class ConfigTests
         File.Copy(GetType(DalreLin.Live.XmlData).Assembly.Location, LibFile, True)
         Try
             Jx_Svr.Svr.LiveDate = Date.MinValue
-            Assert.True(LiveSet(New Date(2000, 1, 1)))
+            Assert.True(Execute("UPDATE AD_tblVersion SET LiveDate = @p0", New Date(2000, 1, 1)))
             Assert.False(cfg.IsUpdate())
             Dim later = Now.AddDays(30)
-            Assert.True(LiveSet(later))
+            Assert.True(Execute("UPDATE AD_tblVersion SET LiveDate = @p0", later))
             Assert.True(cfg.IsUpdate())
             Assert.Equal(later.ToString("g"), Jx_Svr.Svr.LiveDate.ToString("g"))
         Finally
-            LiveSet(Live)
+            Execute("UPDATE AD_tblVersion SET LiveDate = @p0", Live)
             File.Delete(LibFile)
         End Try
     End Sub
-    Private Shared Function LiveSet(value As Date) As Boolean
-        With Jx_Svr
-            .SqlCmdType = CommandType.Text
-            .SqlText = "UPDATE AD_tblVersion SET LiveDate = @LiveDate"
-            .SqlParaClear()
-            .SqlParaAdd("@LiveDate", value)
-            Return .ExecNonTrans()
-        End With
-    End Function
 End Class
 
 Public Class MsgBoxTests

@@ -41,8 +41,16 @@ Public Module TestKit
                                 End Sub)
         Return Function() shown
     End Function
-    ''' <summary>One value of a query on the customer's database.</summary>
+    ''' <summary>One value of a query on the customer's database (values as @p0, @p1 ...).</summary>
     Public Function Scalar(sql As String, ParamArray pars() As Object) As Object
+        Dim dt = Query(sql, pars).ReturnDataTable()
+        Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
+    End Function
+    ''' <summary>A statement on the customer's database, in a transaction; True when it succeeded.</summary>
+    Public Function Execute(sql As String, ParamArray pars() As Object) As Boolean
+        Return Query(sql, pars).ExecNonTrans()
+    End Function
+    Private Function Query(sql As String, pars() As Object) As DalreLin.Live.SqlSvr
         With Jx_Svr
             .SqlCmdType = CommandType.Text
             .SqlText = sql
@@ -50,9 +58,8 @@ Public Module TestKit
             For i As Integer = 0 To pars.Length - 1
                 .SqlParaAdd($"@p{i}", pars(i))
             Next
-            Dim dt = .ReturnDataTable()
-            Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
         End With
+        Return Jx_Svr
     End Function
 End Module
 Public Module TestUI
