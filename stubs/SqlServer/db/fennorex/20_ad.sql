@@ -1,3 +1,4 @@
+-- SQL Server stand-in: the customer's database (Fennorex) in PostgreSQL, schema dbo.
 -- AD: tài khoản Email gửi thư, danh sách người dùng cho bảng trực tuyến, màn hình Email trên menu.
 CREATE TABLE dbo.AD_tblEmailSender (Name text NOT NULL, Address text NOT NULL, PassText text NOT NULL, Host text NOT NULL,
     Port int NOT NULL, IsSSL boolean NOT NULL, LoginID text, UpdatedDate timestamp NOT NULL DEFAULT now());

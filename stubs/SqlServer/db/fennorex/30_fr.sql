@@ -1,3 +1,4 @@
+-- SQL Server stand-in: the customer's database (Fennorex) in PostgreSQL, schema dbo.
 -- FR: mẫu báo cáo của từng danh sách RptListID (RptFile: mẫu dạng chữ của stubs/FastReport/Report.vb, DataProc: hàm
 -- dữ liệu nhận @BranchID, @Date1, @Date2, @MRowID, @LoginID, đăng ký tên "Data"), thông số in của danh sách, người
 -- ký của mẫu, chữ ký của chứng từ MRowID; AD: báo cáo lưu trữ, khai báo gửi Zalo. Chạy lại được.

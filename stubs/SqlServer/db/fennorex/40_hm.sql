@@ -1,3 +1,4 @@
+-- SQL Server stand-in: the customer's database (Fennorex) in PostgreSQL, schema dbo.
 -- HM: quy trình tính lương cuối kỳ. Mỗi bước một thủ tục, cùng ghi nhận lần chạy qua HM_spFlowRun,
 -- từ chối kỳ đã khóa; HM_spEndingLock khóa dữ liệu lương đến một ngày.
 CREATE TABLE dbo.HM_tblFlowRun (RunID serial PRIMARY KEY, StepID text NOT NULL, PeriodID text NOT NULL, BranchID text,

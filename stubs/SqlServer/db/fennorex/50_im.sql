@@ -1,3 +1,4 @@
+-- SQL Server stand-in: the customer's database (Fennorex) in PostgreSQL, schema dbo.
 -- IM: vật tư, phiếu kho (PN nhập mua, II nhập nội bộ, PX xuất, CB phiếu cân/vét kho), tính giá bình quân
 -- gia quyền cuối kỳ, khóa sổ; thiết lập kho; CL: đối tượng.
 CREATE TABLE dbo.IM_tblItem (ItemID text PRIMARY KEY, ItemText text NOT NULL, UnitText text NOT NULL);

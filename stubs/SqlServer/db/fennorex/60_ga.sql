@@ -1,3 +1,4 @@
+-- SQL Server stand-in: the customer's database (Fennorex) in PostgreSQL, schema dbo.
 -- GA: hóa đơn bán hàng, tài khoản phát hành hóa đơn điện tử (UrlWS trỏ vào dịch vụ thay thế trên máy
 -- này), bảng tạm đầu/dòng hóa đơn của người đăng nhập.
 CREATE TABLE dbo.GA_tblInvApi (Userid text NOT NULL, Userpass text NOT NULL, UrlWS text NOT NULL, Taxcode text NOT NULL,

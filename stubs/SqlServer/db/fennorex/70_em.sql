@@ -1,3 +1,4 @@
+-- SQL Server stand-in: the customer's database (Fennorex) in PostgreSQL, schema dbo.
 -- EM: thiết bị, chỉ số giờ máy/km theo ngày, bảng nhận Excel EM_tmpHourOdo của từng người đăng nhập,
 -- mẫu Excel nhận dữ liệu (AD_tblExcel: mã mẫu, mã tải về, tên file).
 CREATE TABLE dbo.EM_tblEquipment (EquipmentID text PRIMARY KEY, EquipmentText text NOT NULL,
