@@ -109,6 +109,12 @@ Public Class Jx_ActionBar
             Exit Sub
         End If
         RaiseEvent ClickSave(Me, e)
+        ' Lưu xong mà form đã có kết quả (DialogResult) thì form đóng lại, kể cả khi mở không modal (MDI).
+        Dim F As Form = FindForm()
+        If F IsNot Nothing AndAlso F.DialogResult <> DialogResult.None AndAlso Not F.Modal Then
+            F.Close()
+            Exit Sub
+        End If
         If _status >= 2 Then StatusPut(1)
     End Sub
     Private Sub btnUndo_Click(sender As Object, e As EventArgs) Handles btnUndo.Click

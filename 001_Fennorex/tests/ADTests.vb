@@ -25,6 +25,7 @@ Public Class ADEmailTests
         Dim logs = CLng(Scalar("SELECT count(*) FROM AD_tblLogs WHERE MenuID = 'ADES'"))
         Assert.Equal("", Refusal(F, "Kế toán", "ketoan@gmail.com", "abcdabcdabcdabcd", "abcdabcdabcdabcd"))
         Assert.Equal(DialogResult.OK, F.DialogResult)
+        Assert.True(F.IsDisposed)
         Assert.Equal(logs + 1, CLng(Scalar("SELECT count(*) FROM AD_tblLogs WHERE MenuID = 'ADES'")))
         M.Close()
         Dim S As New AD_clsSender
