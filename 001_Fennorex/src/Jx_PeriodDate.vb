@@ -62,12 +62,12 @@ Public Class Jx_PeriodDate
     End Property
     Public ReadOnly Property Period1ID As String
         Get
-            Return PeriodOf(Date1)
+            Return Jx_GetPeriodID(Date1)
         End Get
     End Property
     Public ReadOnly Property Period2ID As String
         Get
-            Return PeriodOf(Date2)
+            Return Jx_GetPeriodID(Date2)
         End Get
     End Property
     Public Property PeriodEnable As Boolean
@@ -94,15 +94,6 @@ Public Class Jx_PeriodDate
             cldDate2.Enabled = value
         End Set
     End Property
-
-    ''' <summary>Mã kỳ có khoảng ngày chứa d; rỗng khi không có.</summary>
-    Private Function PeriodOf(d As Date) As String
-        If Periods Is Nothing Then Return ""
-        For Each R As DataRow In Periods.Rows
-            If CDate(R("Date1")).Date <= d.Date AndAlso d.Date <= CDate(R("Date2")).Date Then Return R("PeriodID").ToString
-        Next
-        Return ""
-    End Function
 
     Private Sub cmbPeriod_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbPeriod.SelectionChangeCommitted
         Dim R As DataRowView = TryCast(cmbPeriod.SelectedItem, DataRowView)
