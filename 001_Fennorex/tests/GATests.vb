@@ -23,6 +23,19 @@ Public Class GATests
     End Sub
 
     <Fact>
+    Public Sub InvoiceOverTwentyOneMillionKeepsItsAmounts()
+        Execute("UPDATE GA_tblInvoiceLine SET Unit0Qty = Unit0Qty * 20, BaseBefVat = BaseBefVat * 20 WHERE InvoiceID = 'HD0001'")
+        Try
+            Push()
+            Dim xml = New Hilo_Invoice().XmlInvoice()
+            Assert.Contains("<Total>35000000", xml)
+            Assert.Contains("<Amount>38500000", xml)
+        Finally
+            Execute("UPDATE GA_tblInvoiceLine SET Unit0Qty = Unit0Qty / 20, BaseBefVat = BaseBefVat / 20 WHERE InvoiceID = 'HD0001'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub InvJsonHasNoLineBreaks()
         Dim json = Push().InvJson()
         Assert.DoesNotContain("\n", json)

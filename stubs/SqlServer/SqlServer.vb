@@ -529,7 +529,7 @@ Public Class TdsClient
                     Case Col.Dec
                         Dim d = CDec(v)
                         Dim bits = Decimal.GetBits(d)
-                        Dim mag = (New BigInteger(CUInt(bits(2))) << 64) Or (New BigInteger(CUInt(bits(1))) << 32) Or New BigInteger(CUInt(bits(0)))
+                        Dim mag = (New BigInteger(bits(2) And &HFFFFFFFFL) << 64) Or (New BigInteger(bits(1) And &HFFFFFFFFL) << 32) Or New BigInteger(bits(0) And &HFFFFFFFFL)
                         mag *= BigInteger.Pow(10, scale(i) - ((bits(3) >> 16) And &HFF))
                         Dim mb(15) As Byte
                         Dim raw = mag.ToByteArray(isUnsigned:=True)
