@@ -24,6 +24,7 @@ Public Class GATests
 
     <Fact>
     Public Sub InvoiceOverTwentyOneMillionKeepsItsAmounts()
+        SignIn()
         Execute("UPDATE GA_tblInvoiceLine SET Unit0Qty = Unit0Qty * 20, BaseBefVat = BaseBefVat * 20 WHERE InvoiceID = 'HD0001'")
         Try
             Push()
