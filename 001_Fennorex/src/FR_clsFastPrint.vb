@@ -145,6 +145,8 @@ Public Class FR_clsInfo
 
     Public Sub ListLoad()
         ListData = FR_clsFastPrint.SqlTable("FR_spReport_Load", "@RptListID", RptListID)
+        ' Lưới gắn vào ListBind giữ vị trí cũ khi đổi danh sách: về dòng đầu để danh sách ngắn hơn vẫn có dòng đó.
+        ListBind.Position = 0
         ListBind.DataSource = ListData
     End Sub
     Public ReadOnly Property RptSelected As DataRowView

@@ -51,6 +51,23 @@ Public Class EMTests
     End Sub
 
     <Fact>
+    Public Sub LettersInAReadingAreRefusedAndTheSaveGoesOn()
+        Dim F = Open()
+        Press(F.Jx_ActionBar1, "btnEdit")
+        F.dgcList.CurrentCell = F.dgcList.Rows(0).Cells("HourOdo")
+        F.dgcList.BeginEdit(True)
+        F.dgcList.EditingControl.Text = "abc"
+        F.dgcList.NotifyCurrentCellDirty(True)
+        Assert.False(F.dgcList.EndEdit())
+        Assert.NotEqual("", F.dgcList.CurrentCell.ErrorText)
+        Rows(F).Rows(1)("HourOdo") = 77
+        Press(F.Jx_ActionBar1, "btnSave")
+        Assert.Equal(77D, CDec(Reading("XT01")))
+        Assert.Equal(1520D, CDec(Reading("MX01")))
+        Assert.Equal(1, F.iStatus)
+    End Sub
+
+    <Fact>
     Public Sub TemplateDownloadThenImportIntoTheList()
         Dim F = Open()
         Press(F.Jx_ActionBar1, "btnEdit")

@@ -172,6 +172,28 @@ Public Class FRPreviewTests
     End Sub
 
     <Fact>
+    Public Sub ReloadAfterTheViewedTemplateIsDeletedGoesOn()
+        SignIn()
+        Execute("INSERT INTO FR_tblReport (RptListID, RptRowID, RptTitle, DataProc, RptFile, OrdNo) " &
+                "SELECT RptListID, 'FRT2', 'FR test', DataProc, RptFile, 99 FROM FR_tblReport WHERE RptRowID = 'EMHO01'")
+        Dim P = Open(Sub(para) para.RptRowID = "FRT2")
+        Dim F = P.FindForm
+        Dim Btn = Function(c As Control, n As String) CType(c.Controls.Find(n, True)(0), Button)
+        OnDialog(Of FR_frmManager)(Sub(d)
+                                         OnDialog(Of Jx_MsgShow)(Sub(m) m.DialogResult = DialogResult.Yes)
+                                         Btn(d, "btnDel").PerformClick()
+                                         Btn(d, "btnSave").PerformClick()
+                                         d.Close()
+                                     End Sub)
+        P.ToolBar.Items(0).RaiseClick()
+        Btn(F, "btnDesign").PerformClick()
+        Btn(F, "btnLoad").PerformClick()
+        Assert.Equal(0L, CLng(Scalar("SELECT count(*) FROM FR_tblReport WHERE RptRowID = 'FRT2'")))
+        Dim L = CType(CType(F.Controls.Find("dgcList", True)(0), DataGridView).DataSource, BindingSource)
+        Assert.Equal(CLng(Scalar("SELECT count(*) FROM FR_tblReport WHERE RptListID = 'EMHO'")), CLng(L.Count))
+    End Sub
+
+    <Fact>
     Public Sub PivotWorkbookHoldsTheTemplatesData()
         Dim P = Open()
         Dim Temp = Path.Combine(Path.GetDirectoryName(GetType(FR_frmPreview).Assembly.Location), "Temp")

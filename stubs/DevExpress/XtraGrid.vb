@@ -223,6 +223,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
             RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(e.RowIndex, ColumnGet(e.ColumnIndex)))
         End Sub
 
+        ''' <summary>A value the column can't take is refused: the cell keeps its value and shows why.</summary>
+        Private Sub Grid_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles Grid.DataError
+            e.ThrowException = False
+            Grid.CancelEdit()
+            Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = e.Exception.Message
+        End Sub
+
+        Private Sub Grid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles Grid.CellBeginEdit
+            Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = ""
+        End Sub
+
         Private Sub Grid_DoubleClick(sender As Object, e As EventArgs) Handles Grid.DoubleClick
             RaiseEvent DoubleClick(Me, e)
         End Sub
