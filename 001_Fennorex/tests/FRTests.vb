@@ -209,6 +209,19 @@ Public Class FRPreviewTests
     End Sub
 
     <Fact>
+    Public Sub PivotIntoAFileThatIsNotAWorkbookIsRefused()
+        Dim P = Open()
+        Dim Bad = Path.Combine(Path.GetTempPath, "FR_not_a_workbook.xlsx")
+        File.WriteAllText(Bad, "không phải sổ Excel")
+        OnDialog(Of Form)(Sub(d)
+                              d.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Bad
+                              d.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                          End Sub, "DialogForm")
+        Click(P, "btnSave", "btnPivot2")
+        Assert.Equal("không phải sổ Excel", File.ReadAllText(Bad))
+    End Sub
+
+    <Fact>
     Public Sub ZaloMessageIsRecordedOrRefused()
         Dim P = Open()
         Dim Url = CStr(Scalar("SELECT ApiUrl FROM AD_tblZalo")).Replace("/send", "/messages?phone=0912345678")

@@ -21,11 +21,11 @@ Public Module TestKit
         If Original IsNot Nothing Then File.WriteAllBytes(Settings, Original)
     End Sub
 
-    ''' <summary>Runs action on the next visible form of type T (a modal dialog shown after this call).</summary>
-    Public Sub OnDialog(Of T As Form)(action As Action(Of T))
+    ''' <summary>Runs action on the next visible form of type T, or of the type named typeName (a modal dialog shown after this call).</summary>
+    Public Sub OnDialog(Of T As Form)(action As Action(Of T), Optional typeName As String = "")
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                   Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso (typeName = "" OrElse x.GetType.Name = typeName))
                                    If f Is Nothing Then Return
                                    timer.Dispose()
                                    action(f)

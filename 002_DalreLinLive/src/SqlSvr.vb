@@ -103,19 +103,24 @@ Public Class SqlSvr
     Public Function ExcelPivotOpen(fileOut As String, fileXls As String, title As String) As Boolean
         Dim dt = PivotData(fileXls)
         If dt.Columns.Count = 0 Then Return False
-        Using wb As New ClosedXML.Excel.XLWorkbook(fileOut)
-            Dim ws As ClosedXML.Excel.IXLWorksheet = Nothing
-            If wb.TryGetWorksheet("Data", ws) Then
-                For Each t In ws.Tables.ToList
-                    ws.Tables.Remove(t.Name)
-                Next
-                ws.Clear()
-            Else
-                ws = wb.Worksheets.Add("Data")
-            End If
-            PivotPut(ws, dt, title)
-            wb.Save()
-        End Using
+        Try
+            Using wb As New ClosedXML.Excel.XLWorkbook(fileOut)
+                Dim ws As ClosedXML.Excel.IXLWorksheet = Nothing
+                If wb.TryGetWorksheet("Data", ws) Then
+                    For Each t In ws.Tables.ToList
+                        ws.Tables.Remove(t.Name)
+                    Next
+                    ws.Clear()
+                Else
+                    ws = wb.Worksheets.Add("Data")
+                End If
+                PivotPut(ws, dt, title)
+                wb.Save()
+            End Using
+        Catch ex As Exception
+            ExShow(ex)
+            Return False
+        End Try
         Return Libs.Jx_OpenFile(fileOut)
     End Function
     Private Function PivotData(fileXls As String) As DataTable
