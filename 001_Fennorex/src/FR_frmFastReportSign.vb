@@ -25,6 +25,8 @@ Public Class FR_frmFastReportSign
         If Not FR_clsFastPrint.SqlRun("FR_spReportSign_Clear", "@RptRowID", RptRowID) Then Exit Sub
         Dim i As Integer = 0
         For Each R As DataRow In ListData.Select("", "", DataViewRowState.CurrentRows)
+            ' Dòng trống lưới thêm vào không phải người ký.
+            If $"{R("SignTitle")}{R("SignName")}".Trim = "" Then Continue For
             i += 1
             If Not FR_clsFastPrint.SqlRun("FR_spReportSign_Save", "@RptRowID", RptRowID, "@OrdNo", i, "@SignTitle", R("SignTitle"), "@SignName", R("SignName")) Then Exit Sub
         Next

@@ -27,6 +27,16 @@ Namespace DevExpress.XtraGrid
                 If value IsNot Nothing AndAlso value.GridControl IsNot Me Then value.GridControl = Me
             End Set
         End Property
+
+        ''' <summary>
+        ''' Delete skips a row the bound list no longer holds: Mono's grid can keep a row for a blank new row that
+        ''' its list has already dropped, and removing it would reach past the list's end.
+        ''' </summary>
+        Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+            If e.KeyCode = Keys.Delete AndAlso DataSource IsNot Nothing AndAlso
+                SelectedRows.Cast(Of DataGridViewRow).Any(Function(r) Not r.IsNewRow AndAlso r.DataBoundItem Is Nothing) Then Return True
+            Return MyBase.ProcessDataGridViewKey(e)
+        End Function
     End Class
 End Namespace
 
@@ -228,6 +238,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             e.ThrowException = False
             Grid.CancelEdit()
             Grid.Rows(e.RowIndex).Cells(e.ColumnIndex).ErrorText = e.Exception.Message
+            Grid.Focus()
         End Sub
 
         Private Sub Grid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles Grid.CellBeginEdit
