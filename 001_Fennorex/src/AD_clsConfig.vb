@@ -21,8 +21,8 @@ Public Class AD_clsConfig
 #Region " Function Nhom Chuc Nang1 last add " 'Các hàm trích lọc, nạp, ghi dữ liệu...
     Public Sub LastGet()
         ListLoad()
-        ConfigCol(ListData)
         If ListData Is Nothing Then Return
+        ConfigCol(ListData)
         If ListData.Rows.Count > 0 Then
             ' Newest entry first, so First is the most recent save.
             Dim xx = From rd In ListData Order By rd.Field(Of DateTime)("CreatedDate") Descending Select rd 'Sắp xếp  giảm dần
@@ -51,6 +51,7 @@ Public Class AD_clsConfig
     End Sub
     Public Sub ListLoad()
         ListData = Jx_Xml.Table1XmlSchema(XmlFile)
+        If ListData Is Nothing Then Return
         ' The bound view shows the newest entry first.
         ListData.DefaultView.Sort = "CreatedDate DESC"
         ListData.DefaultView.ApplyDefaultSort = True

@@ -122,7 +122,6 @@ Partial Class Jx_MsgShow
         Me.Appearance.Options.UseFont = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 14.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(445, 241)
         Me.ControlBox = False
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
@@ -133,6 +132,7 @@ Partial Class Jx_MsgShow
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Name = "Jx_MsgShow"
         Me.Text = "Thông báo . . ."
+        Me.ClientSize = New System.Drawing.Size(445, 241)
         CType(Me.txtMsg.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picLogo.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picIcon.Properties, System.ComponentModel.ISupportInitialize).EndInit()

@@ -7,6 +7,8 @@ Imports DevExpress.XtraEditors
 Public Class Jx_PeriodDate
     Inherits XtraUserControl
     Private Periods As DataTable
+    ' Kỳ đổi do chương trình (nạp danh sách, đặt ngày, đặt PeriodID) thì không đặt lại hai ngày.
+    Private IsSetting As Boolean
     Private ReadOnly lblPeriod As New Label With {.Text = "Kỳ:", .AutoSize = True, .Margin = New Padding(3, 6, 0, 0)}
     Private ReadOnly lblDate As New Label With {.Text = "Từ ngày - đến ngày:", .AutoSize = True, .Margin = New Padding(6, 6, 0, 0)}
     Private WithEvents cmbPeriod As New Jx_Combo With {.Width = 70, .DropDownStyle = ComboBoxStyle.DropDownList}
@@ -31,9 +33,11 @@ Public Class Jx_PeriodDate
             .SqlText = "AD_spPeriod_Load"
             Periods = .ReturnDataTable()
         End With
+        IsSetting = True
         cmbPeriod.DataSource = Periods
         cmbPeriod.DisplayMember = "PeriodID"
         cmbPeriod.ValueMember = "PeriodID"
+        IsSetting = False
     End Sub
 
     Public Property Date1 As Date
@@ -50,6 +54,8 @@ Public Class Jx_PeriodDate
         End Get
         Set(value As Date)
             cldDate2.DateTime = value
+            ' Ô kỳ hiện kỳ chứa ngày đến.
+            If Periods IsNot Nothing Then PeriodID = Jx_GetPeriodID(value)
         End Set
     End Property
     Public Property PeriodID As String
@@ -57,7 +63,9 @@ Public Class Jx_PeriodDate
             Return If(cmbPeriod.SelectedValue, "").ToString
         End Get
         Set(value As String)
+            IsSetting = True
             cmbPeriod.SelectedValue = value
+            IsSetting = False
         End Set
     End Property
     Public ReadOnly Property Period1ID As String
@@ -95,9 +103,10 @@ Public Class Jx_PeriodDate
         End Set
     End Property
 
-    Private Sub cmbPeriod_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbPeriod.SelectionChangeCommitted
+    ' Người dùng đổi kỳ, bằng chuột hay bàn phím: hai ngày theo kỳ đó.
+    Private Sub cmbPeriod_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbPeriod.SelectedIndexChanged
         Dim R As DataRowView = TryCast(cmbPeriod.SelectedItem, DataRowView)
-        If R Is Nothing Then Exit Sub
+        If IsSetting OrElse R Is Nothing Then Exit Sub
         Date1 = CDate(R("Date1"))
         Date2 = CDate(R("Date2"))
     End Sub

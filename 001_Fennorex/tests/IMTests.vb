@@ -58,6 +58,25 @@ Public Class IMViewAvgTests
     End Sub
 
     <Fact>
+    Public Sub PeriodBoxFollowsTheDatesAndAnyChoiceSetsThem()
+        SignIn()
+        Dim MA As New Jx_MenuAllow
+        MA.ParaFR.MenuID = "IMVA"
+        MA.AllowLoad()
+        Using F As New IM_frmViewAvg With {.MenuAllow = MA}
+            F.Show()
+            Application.DoEvents()
+            Dim P = F.Jx_PeriodDate1
+            Assert.Equal(Jx_CurrentDate.ToString("yyyyMM"), P.PeriodID)
+            ' A choice made with the keyboard moves the selected index only.
+            P.Controls(0).Controls.OfType(Of Jx_Combo).Single.SelectedIndex -= 1
+            Dim Month = New Date(Jx_CurrentDate.Year, Jx_CurrentDate.Month, 1).AddMonths(-1)
+            Assert.Equal(Month, P.Date1)
+            Assert.Equal(Month.AddMonths(1).AddDays(-1), P.Date2)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IssueBeyondStockStopsTheRun()
         SignIn()
         Execute("INSERT INTO IM_tblVoucher VALUES ('PXTEST', 'CN02', '2026-11-28', 'PX', false)")

@@ -35,6 +35,15 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub StartWithoutASettingsFileSaysSoAndStops()
+        SignIn()
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DalreLin.Info.xml"))
+        Dim msg = MsgAnswer()
+        Assert.False(Jx_Start())
+        Assert.Equal("Chưa có kết nối dữ liệu trong DalreLin.Info.xml.", msg())
+    End Sub
+
+    <Fact>
     Public Sub MenuMdiRefusesWithoutRightAndWithoutScreen()
         SignIn("user1")
         Dim F As New Jx_MenuMain
