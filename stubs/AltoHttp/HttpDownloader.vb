@@ -1,13 +1,8 @@
-' Stand-in for AltoHttp.HttpDownloader: downloads a URL into a file, reporting progress.
+' Stand-in for AltoHttp.HttpDownloader: downloads a URL into a file, raising a progress event per block.
 Imports System.IO
 Imports System.Net
 
 Public Class ProgressChangedEventArgs : Inherits EventArgs
-    ''' <summary>Percent done, 0 to 100 (0 while the size is unknown).</summary>
-    Public Property Progress As Double
-    Public Property ReceivedBytes As Long
-    ''' <summary>-1 when the server sends no length.</summary>
-    Public Property TotalBytes As Long
 End Class
 
 Public Class HttpDownloader
@@ -28,14 +23,12 @@ Public Class HttpDownloader
         Using Res = CType(Req.GetResponse(), HttpWebResponse), Src = Res.GetResponseStream()
             Try
                 Using Dst = File.Create(FullFileName)
-                    Dim Buf(16383) As Byte, Total = Res.ContentLength, Got As Long = 0, n As Integer
+                    Dim Buf(16383) As Byte, n As Integer
                     Do
                         n = Src.Read(Buf, 0, Buf.Length)
                         If n <= 0 Then Exit Do
                         Dst.Write(Buf, 0, n)
-                        Got += n
-                        RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs With {
-                            .ReceivedBytes = Got, .TotalBytes = Total, .Progress = If(Total > 0, Got * 100.0 / Total, 0)})
+                        RaiseEvent ProgressChanged(Me, New ProgressChangedEventArgs)
                     Loop
                 End Using
             Catch

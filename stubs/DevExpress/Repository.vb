@@ -3,7 +3,6 @@
 Namespace DevExpress.XtraEditors.Controls
     Public Enum ButtonPredefines
         Combo
-        Ellipsis
     End Enum
 
     Public Enum BorderStyles

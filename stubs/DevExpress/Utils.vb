@@ -10,14 +10,10 @@ Namespace DevExpress.Utils
     Public Enum HorzAlignment
         [Default]
         Near
-        Center
-        Far
     End Enum
 
     Public Enum FormatType
-        None
         Numeric
-        DateTime
     End Enum
 
     Public Class FormatInfo

@@ -6,13 +6,11 @@ Imports DevExpress.XtraEditors.Repository
 
 Namespace DevExpress.XtraEditors
     Public Enum DropDownArrowStyle
-        [Default]
         Show
         Hide
     End Enum
 
     Public Enum LabelAutoSizeMode
-        [Default]
         None
     End Enum
 
@@ -23,19 +21,16 @@ Namespace DevExpress.XtraEditors
     End Enum
 
     Public Enum LabelLineOrientation
-        [Default]
         Horizontal
         Vertical
     End Enum
 
     Public Enum ImageLocation
-        [Default]
         MiddleCenter
         MiddleLeft
     End Enum
 
     Public Enum ImageAlignToText
-        None
         LeftCenter
         LeftTop
     End Enum
@@ -401,14 +396,6 @@ Namespace DevExpress.XtraEditors
         Public Sub New()
             Properties.Changed = AddressOf PropertiesApply
         End Sub
-        Public Property EditValue As Object
-            Get
-                Return Checked
-            End Get
-            Set(value As Object)
-                Checked = If(value Is Nothing OrElse IsDBNull(value), False, CBool(value))
-            End Set
-        End Property
         Public Property ToolTip As String
             Get
                 Return TipGet(Me)

@@ -1,8 +1,7 @@
-' Stand-in for DevExpress (DevExpress.XtraGrid and its Views, Columns) on plain WinForms: GridControl is a
+' Stand-in for DevExpress (DevExpress.XtraGrid and its Views) on plain WinForms: GridControl is a
 ' DataGridView showing its DataSource; GridView reads and styles its rows. Row handles are the indexes
 ' of the DataGridView rows in their current (sorted) order.
 Imports DevExpress.Utils
-Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base
 
 Namespace DevExpress.XtraGrid
@@ -37,12 +36,6 @@ Namespace DevExpress.XtraGrid
                 SelectedRows.Cast(Of DataGridViewRow).Any(Function(r) Not r.IsNewRow AndAlso r.DataBoundItem Is Nothing) Then Return True
             Return MyBase.ProcessDataGridViewKey(e)
         End Function
-    End Class
-End Namespace
-
-Namespace DevExpress.XtraGrid.Columns
-    Public Class GridColumn
-        Public Property FieldName As String = ""
     End Class
 End Namespace
 
@@ -82,21 +75,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public Class RowCellStyleEventArgs
         Inherits EventArgs
         Public ReadOnly Property RowHandle As Integer
-        Public ReadOnly Property Column As GridColumn
         Public ReadOnly Property Appearance As New AppearanceObject
-        Public Sub New(rowHandle As Integer, column As GridColumn)
+        Public Sub New(rowHandle As Integer)
             Me.RowHandle = rowHandle
-            Me.Column = column
         End Sub
     End Class
 
     Public Class RowCellClickEventArgs
         Inherits EventArgs
         Public ReadOnly Property RowHandle As Integer
-        Public ReadOnly Property Column As GridColumn
-        Public Sub New(rowHandle As Integer, column As GridColumn)
+        Public Sub New(rowHandle As Integer)
             Me.RowHandle = rowHandle
-            Me.Column = column
         End Sub
     End Class
 
@@ -187,11 +176,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Protected Overridable Sub OnDataBound()
         End Sub
 
-        Private Function ColumnGet(index As Integer) As GridColumn
-            Dim col As DataGridViewColumn = Grid.Columns(index)
-            Return New GridColumn With {.FieldName = If(col.DataPropertyName = "", col.Name, col.DataPropertyName)}
-        End Function
-
         Private Sub Grid_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles Grid.DataBindingComplete
             Grid.MultiSelect = OptionsSelection.MultiSelect
             If OptionsSelection.MultiSelectMode = GridMultiSelectMode.CheckBoxRowSelect AndAlso Not Grid.Columns.Contains(CheckName) Then
@@ -221,7 +205,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Private Sub Grid_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles Grid.CellFormatting
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
-            Dim args As New RowCellStyleEventArgs(e.RowIndex, ColumnGet(e.ColumnIndex))
+            Dim args As New RowCellStyleEventArgs(e.RowIndex)
             RaiseEvent RowCellStyle(Me, args)
             If Not args.Appearance.ForeColor.IsEmpty Then e.CellStyle.ForeColor = args.Appearance.ForeColor
             If Not args.Appearance.BackColor.IsEmpty Then e.CellStyle.BackColor = args.Appearance.BackColor
@@ -230,7 +214,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private Sub Grid_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles Grid.CellClick
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             PositionSet(e.RowIndex)
-            RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(e.RowIndex, ColumnGet(e.ColumnIndex)))
+            RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(e.RowIndex))
         End Sub
 
         ''' <summary>A value the column can't take is refused: the cell keeps its value and shows why.</summary>

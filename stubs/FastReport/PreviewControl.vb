@@ -104,9 +104,8 @@ Namespace Preview
                 Dim B = New ButtonItem("btnPrint", "Print")
                 AddHandler B.Click, Sub() PrintText()
                 .Add(B)
-                B = New ButtonItem("btnOpen", "Open")
-                AddHandler B.Click, Sub() OpenText()
-                .Add(B)
+                ' The program hides Open; it has no stand-in action.
+                .Add(New ButtonItem("btnOpen", "Open"))
                 Dim Save As New ButtonItem("btnSave", "Save") With {.AutoExpandOnClick = True}
                 For Each F In {"Pdf:pdf", "RichText:rtf", "Xlsx:xlsx", "Xls:xls", "Docx:docx", "Pptx:pptx", "Ods:ods", "Odt:odt",
                                "Xml:xml", "Xaml:xaml", "Html:html", "Mht:mht", "Image:png", "Svg:svg", "Text:txt", "Zpl:zpl", "Ppml:ppml", "PS:ps"}
@@ -159,11 +158,6 @@ Namespace Preview
         Private Sub ExportText(ByVal ext As String)
             Using D As New SaveFileDialog With {.Filter = $"*.{ext}|*.{ext}", .DefaultExt = ext, .InitialDirectory = If(SaveInitialDirectory, "")}
                 If D.ShowDialog(Me) = DialogResult.OK Then IO.File.WriteAllText(D.FileName, Box.Text, System.Text.Encoding.UTF8)
-            End Using
-        End Sub
-        Private Sub OpenText()
-            Using D As New OpenFileDialog With {.Filter = "*.txt|*.txt|*.*|*.*"}
-                If D.ShowDialog(Me) = DialogResult.OK Then Box.Text = IO.File.ReadAllText(D.FileName)
             End Using
         End Sub
         Private Sub PrintText()

@@ -7,7 +7,6 @@
 '                           (the first row outside a band)
 '   [Token|format]          the value formatted with String.Format("{0:format}")
 '   [Band:Table] ... [/Band] the lines between are written once for each row of Table
-Imports System.IO
 Imports System.Text.RegularExpressions
 
 Public Class Report
@@ -15,15 +14,10 @@ Public Class Report
     Private ReadOnly Parameters As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
     Private Shared ReadOnly TokenRx As New Regex("\[([^\[\]\|:/]+)(\|([^\[\]]*))?\]")
 
-    Public Property FileName As String = ""
-    Public Property TemplateText As String = ""
+    Private TemplateText As String = ""
     Public ReadOnly Property PreparedText As String = ""
     Public Property Preview As Preview.PreviewControl
 
-    Public Sub Load(ByVal fileName As String)
-        LoadFromString(File.ReadAllText(fileName))
-        Me.FileName = fileName
-    End Sub
     Public Sub LoadFromString(ByVal text As String)
         TemplateText = text
         _PreparedText = ""
@@ -98,24 +92,9 @@ Public Class Report
             End Function)
     End Function
 
-    Public Sub Show()
-        Prepare()
-        ShowPrepared()
-    End Sub
-    ''' <summary>Shows the prepared text in Preview, or in a window of its own when none is set.</summary>
+    ''' <summary>Shows the prepared text in Preview.</summary>
     Public Sub ShowPrepared()
-        If Preview Is Nothing Then
-            Dim F As New Form With {.Text = FileName, .Size = New Size(800, 600)}
-            Dim P As New Preview.PreviewControl With {.Dock = DockStyle.Fill}
-            F.Controls.Add(P)
-            P.Report = Me
-            F.Show()
-        Else
-            Preview.Report = Me
-        End If
-    End Sub
-    Public Sub ExportText(ByVal fileName As String)
-        File.WriteAllText(fileName, PreparedText, System.Text.Encoding.UTF8)
+        Preview.Report = Me
     End Sub
 End Class
 
