@@ -22,7 +22,7 @@ INSERT INTO dbo.AD_tblUserBranch VALUES ('admin', 'CN01', 2), ('admin', 'CN02', 
 INSERT INTO dbo.AD_tblPeriod SELECT to_char(d, 'YYYYMM'), d, (d + interval '1 month - 1 day')::date
     FROM generate_series(date '2024-01-01', date '2030-12-01', interval '1 month') AS d;
 INSERT INTO dbo.AD_tblSetup VALUES ('VND', true, true);
--- Nhóm menu; mỗi issue thêm màn hình của mình vào nhóm và quyền của người dùng.
+-- Nhóm menu; mỗi phân hệ của chương trình thêm màn hình của mình vào nhóm và quyền của người dùng.
 INSERT INTO dbo.AD_tblMenu (MenuID, MenuText, ModuleID, OrdNo) VALUES ('AD', 'Hệ thống', 'AD', 1), ('EM', 'Thiết bị', 'EM', 2),
     ('HM', 'Nhân sự - Tiền lương', 'HM', 3), ('IM', 'Kho', 'IM', 4);
 

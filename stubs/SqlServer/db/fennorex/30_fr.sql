@@ -1,13 +1,7 @@
 -- SQL Server stand-in: the customer's database (Fennorex) in PostgreSQL, schema dbo.
 -- FR: mẫu báo cáo của từng danh sách RptListID (RptFile: mẫu dạng chữ của stubs/FastReport/Report.vb, DataProc: hàm
 -- dữ liệu nhận @BranchID, @Date1, @Date2, @MRowID, @LoginID, đăng ký tên "Data"), thông số in của danh sách, người
--- ký của mẫu, chữ ký của chứng từ MRowID; AD: báo cáo lưu trữ, khai báo gửi Zalo. Chạy lại được.
-DROP TABLE IF EXISTS dbo.FR_tblReport, dbo.FR_tblReportUser, dbo.FR_tblReportSign, dbo.FR_tblReportSigned,
-    dbo.AD_tblFiles, dbo.AD_tblZalo CASCADE;
-DROP FUNCTION IF EXISTS dbo.FR_spReport_Load, dbo.FR_spReport_Save, dbo.FR_spReport_Del, dbo.FR_spReportUser_Load,
-    dbo.FR_spReportUser_Save, dbo.FR_spReportSign_Load, dbo.FR_spReportSign_Clear, dbo.FR_spReportSign_Save,
-    dbo.FR_spReportSigned_Save, dbo.FR_spEMHO_Readings, dbo.FR_spEMHO_Equipment, dbo.AD_spFiles_Load, dbo.AD_spFiles_Save,
-    dbo.AD_spFiles_Del, dbo.AD_spZalo_Load;
+-- ký của mẫu, chữ ký của chứng từ MRowID; AD: báo cáo lưu trữ, khai báo gửi Zalo.
 
 CREATE TABLE dbo.FR_tblReport (RptRowID text PRIMARY KEY, RptListID text NOT NULL, RptTitle text NOT NULL, RptText text,
     DataProc text, RptFile text NOT NULL DEFAULT '', IsSignature boolean NOT NULL DEFAULT false, OrdNo int NOT NULL DEFAULT 0);
