@@ -46,24 +46,17 @@ Public Class ADPanelTests
         Dim M = MainShow()
         Jx_ShowAlert(M, "Thông báo 1", "Thông báo")
         Jx_ShowAlert(M, "Thông báo 2", "Thông báo")
-        Dim grid = M.ucNotifications.dgvNotifications
         Dim data = CType(M.ucNotifications.dgcNotifications.DataSource, DataTable)
         Assert.Equal("Thông báo 2", data.Rows(0)("Notifications"))
         Assert.Equal(3, data.Rows.Count)
-        ' A new session: earlier rows lose the red colour.
+        ' An empty id starts a new session; the rows before it keep theirs.
         M.ucNotifications.MsgAdd("Phiên mới", "Test", "")
-        Assert.Equal(Color.Tomato, CellColour(grid, 0))
-        Assert.NotEqual(Color.Tomato, CellColour(grid, 1))
+        Assert.NotEqual(data.Rows(0)("SessionID"), data.Rows(1)("SessionID"))
+        Assert.Equal(data.Rows(1)("SessionID"), data.Rows(2)("SessionID"))
         M.ucNotifications.MsgClear()
         Assert.Equal(0, data.Rows.Count)
         M.Close()
     End Sub
-    ''' <summary>The fore colour the grid gives a row's first cell when it formats it.</summary>
-    Private Shared Function CellColour(grid As Jx_GridView, row As Integer) As Color
-        Dim e As New DataGridViewCellFormattingEventArgs(0, row, "", GetType(String), New DataGridViewCellStyle)
-        GetType(DevExpress.XtraGrid.Views.Grid.GridView).GetMethod("Grid_CellFormatting", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {Nothing, e})
-        Return e.CellStyle.ForeColor
-    End Function
 
     <Fact>
     Public Sub OnlineUsersMergedAndKeptWhenCentralIsDown()
@@ -73,16 +66,15 @@ Public Class ADPanelTests
         Dim admin = data.Select("UserID = 'admin'")(0)
         Assert.False(IsDBNull(admin("Connect_time")))
         Assert.False(IsDBNull(admin("LineID")))
-        M.Close()
-        ' The central server unreachable: the list stays as loaded, the grid as it was.
+        ' The central server unreachable: the grid keeps the list it showed.
         Dim Settings = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DalreLin.Info.xml")
         Try
             IO.File.WriteAllText(Settings, IO.File.ReadAllText(Settings).Replace("127.0.0.1,14330", "127.0.0.1,14339"))
-            Dim U As New AD_ucOnline
-            U.DataLoad()
-            Assert.Null(U.dgcList.DataSource)
+            M.ucOnline.DataLoad()
+            Assert.Same(data, M.ucOnline.dgcList.DataSource)
         Finally
             SettingsRestore()
+            M.Close()
         End Try
     End Sub
 End Class

@@ -94,6 +94,21 @@ Public Class EMTests
         Press(F.Jx_ActionBar1, "btnSave")
         Assert.Equal(777D, CDec(Reading("XT01")))
     End Sub
+    <Fact>
+    Public Sub UnreadableExcelFileIsReported()
+        SignIn()
+        Dim Bad = Path.Combine(Path.GetTempPath, "EM_not_excel.xlsx")
+        File.WriteAllText(Bad, "không phải Excel")
+        Using X As New Jx_ExcelImport With {.ExcelHash = "EM007", .Sheets = New List(Of String) From {"EM_tmpHourOdo"}}
+            X.Show()
+            X.txtFile.Text = Bad
+            X.Jx_ActionBar1.SaveEnable = True
+            Dim msg = MsgAnswer()
+            Press(X.Jx_ActionBar1, "btnSave")
+            Assert.StartsWith("Không đọc được file Excel: ", msg())
+            Assert.True(X.pageSource.PageVisible)
+        End Using
+    End Sub
     ''' <summary>A copy of the downloaded template with one more row on its sheet.</summary>
     Private Shared Sub SheetRowAdd(template As String, book As String, cells As String)
         File.Copy(template, book, True)

@@ -65,6 +65,15 @@ Public Class GATests
     End Sub
 
     <Fact>
+    Public Sub InvGetOfAnUnknownKeySaysSo()
+        Dim P = Push()
+        P.InvPub.VanGuiID = "khong-co"
+        Dim msg = MsgAnswer()
+        Assert.False(P.InvGet())
+        Assert.Equal("Không tìm thấy hóa đơn có Fkey khong-co.", msg())
+    End Sub
+
+    <Fact>
     Public Sub RefusedPublishShowsTheProvidersMessageAndSavesNothing()
         Dim P = Push()
         Execute("UPDATE GA_tblInvApi SET Userpass = 'sai'")

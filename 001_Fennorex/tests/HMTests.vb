@@ -32,6 +32,27 @@ Public Class HMTests
     End Function
 
     <Fact>
+    Public Sub PeriodDialogRefusesAnUnknownPeriodAndABranchNotAllowed()
+        SignIn()
+        Dim F = CType(MenuOpen(MainShow(), "HMEF"), HM_frmEndingFlow)
+        Dim Refused As New List(Of String)
+        OnDialog(Of HM_frmEndingFlow00)(Sub(D)
+                                            D.cmbPeriodID.Text = "209912"
+                                            D.cmbBranchID.Text = "CN01"
+                                            D.btnOK.PerformClick()
+                                            Refused.Add(Jx_ErrorPro.GetError(D.cmbPeriodID))
+                                            D.cmbPeriodID.Text = "202611"
+                                            D.cmbBranchID.Text = "CN03"
+                                            D.btnOK.PerformClick()
+                                            Refused.Add(Jx_ErrorPro.GetError(D.cmbBranchID))
+                                            D.btnCancel.PerformClick()
+                                        End Sub)
+        F.btnFlow00.PerformClick()
+        Assert.Equal({"Không có kỳ này.", "Anh/Chị không được dùng chi nhánh này."}, Refused)
+        Assert.All(Steps(F), Sub(x) Assert.False(x))
+    End Sub
+
+    <Fact>
     Public Sub PeriodThenStepsWithRightsLogsAndLock()
         SignIn()
         Jx_Svr.Svr.IsShowEx = False

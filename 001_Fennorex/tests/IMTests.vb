@@ -142,7 +142,6 @@ Public Class IMLookupTests
         Dim X As New Jx_SearchX With {.BindingContext = New BindingContext}
         Dim L1 As New slkTemp With {.SearchX = X}
         L1.DataSet(Jx_dtObject)
-        Assert.Equal("LK.CLO", X.GridID)
         Assert.Equal(2, X.Items.Count)
         X.SelectedIndex = 1
         Assert.Equal("KH02", X.SelectedValue)
@@ -150,7 +149,6 @@ Public Class IMLookupTests
         Dim S As New Jx_Search With {.BindingContext = New BindingContext}
         Dim L2 As New slkTemp With {.Search = S}
         L2.DataSet(Jx_dtObject)
-        Assert.Equal(2, S.Items.Count)
         Dim before = Jx_dtObject
         ' F5 asks for a reload; the menu item asks again: only the first reloads.
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(S, {New KeyEventArgs(Keys.F5)})

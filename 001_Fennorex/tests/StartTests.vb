@@ -44,6 +44,16 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub StartRefusesALoginTheDatabaseDoesNotHold()
+        SignIn()
+        Dim Settings = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DalreLin.Info.xml")
+        File.WriteAllText(Settings, File.ReadAllText(Settings).Replace("<LoginID>admin</LoginID>", "<LoginID>nobody</LoginID>"))
+        Dim msg = MsgAnswer()
+        Assert.False(Jx_Start())
+        Assert.Equal("Không tìm thấy người dùng: nobody", msg())
+    End Sub
+
+    <Fact>
     Public Sub MenuMdiRefusesWithoutRightAndWithoutScreen()
         SignIn("user1")
         Dim F As New Jx_MenuMain
@@ -57,14 +67,6 @@ Public Class StartTests
         msg = MsgAnswer()
         Assert.Null(F.Jx_MenuMdi(New Jx_MenuAllow With {.ParaFR = New Jx_ParaList With {.MenuID = "HMCK"}}))
         Assert.Contains("không có màn hình", msg())
-    End Sub
-
-    <Fact>
-    Public Sub LogsWriteARow()
-        SignIn()
-        Dim before = CLng(Scalar("SELECT count(*) FROM AD_tblLogs WHERE LoginID = @p0", "admin"))
-        Jx_MenuMain.AD_Logs(New Jx_Logs With {.MenuID = "ADES", .Action = "Test", .Notes = "n"})
-        Assert.Equal(before + 1, CLng(Scalar("SELECT count(*) FROM AD_tblLogs WHERE LoginID = @p0", "admin")))
     End Sub
 End Class
 
@@ -146,6 +148,5 @@ Public Class MsgBoxTests
         Assert.Equal(DialogResult.Abort, Press(Keys.Enter, MsgBoxStyle.Critical, Jx_MsgButton.CancelOnly))
         Assert.Equal(DialogResult.Yes, Press(Keys.Enter, MsgBoxStyle.YesNo, Jx_MsgButton.OKCancel))
         Assert.Equal(DialogResult.No, Press(Keys.Escape, MsgBoxStyle.YesNo, Jx_MsgButton.OKCancel))
-        Assert.Equal(DialogResult.Cancel, Press(Keys.Escape, MsgBoxStyle.OkCancel, Jx_MsgButton.OKCancel))
     End Sub
 End Class

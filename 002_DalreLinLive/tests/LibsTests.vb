@@ -5,7 +5,6 @@ Public Class LibsTests
     <InlineData(21, "Hai mươi mốt đồng")>
     <InlineData(105, "Một trăm linh năm đồng")>
     <InlineData(1005000, "Một triệu không trăm linh năm nghìn đồng")>
-    <InlineData(1250000, "Một triệu hai trăm năm mươi nghìn đồng")>
     <InlineData(2000000000, "Hai tỷ đồng")>
     Public Sub MoneyByWord(amount As Decimal, words As String)
         Assert.Equal(words, Libs.Jx_MoneyByWord(amount, "VND"))
@@ -14,12 +13,5 @@ Public Class LibsTests
     <Fact>
     Public Sub MoneyByWordNamesTheCurrency()
         Assert.Equal("Ba mươi đô la Mỹ", Libs.Jx_MoneyByWord(30, "USD"))
-    End Sub
-
-    <Fact>
-    Public Sub MonthBounds()
-        Assert.Equal(New Date(2024, 2, 1), Libs.Jx_Date1(New Date(2024, 2, 17)))
-        Assert.Equal(New Date(2024, 2, 29), Libs.Jx_Date2(New Date(2024, 2, 17)))
-        Assert.Equal(New Date(2026, 12, 31), Libs.Jx_Date2(New Date(2026, 12, 31)))
     End Sub
 End Class

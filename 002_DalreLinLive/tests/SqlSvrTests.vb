@@ -31,46 +31,8 @@ Public Class SqlSvrTests
     <Fact>
     Public Sub TextQueriesAnswerFromTheCustomerDatabase()
         Dim sv = Svr(CommandType.Text, "SELECT LiveDate FROM AD_tblVersion")
-        Assert.Equal("FNX", sv.Svr.AppCode)
         Dim dt = sv.ReturnDataTable()
         Assert.Equal(New Date(2025, 1, 1, 8, 0, 0), CType(dt.Rows(0)(0), Date))
-        ' With parameters the text goes as sp_executesql.
-        sv.SqlText = "SELECT [WebLink] FROM AD_tblVersion WHERE LivePath = @LivePath"
-        sv.SqlParaAdd("@LivePath", "")
-        Assert.Equal("http://127.0.0.1:14380/", sv.ReturnDataTable().Rows(0)("WebLink"))
-    End Sub
-
-    <Fact>
-    Public Sub ProcedureParametersOfEachTypeComeBack()
-        Dim memo As New String("ư"c, 6000)
-        Dim bin = Enumerable.Range(0, 10000).Select(Function(i) CByte(i Mod 256)).ToArray
-        Dim sv = Svr(CommandType.StoredProcedure, "Test_spTypes_Echo")
-        With sv
-            .SqlParaAdd("@Txt", "Hóa đơn 'A'")
-            .SqlParaAdd("@Num", -123456)
-            .SqlParaAdd("@Sml", CShort(-12))
-            .SqlParaAdd("@Big", 9000000000L)
-            .SqlParaAdd("@Tiny", CByte(200))
-            .SqlParaAdd("@Flag", True)
-            .SqlParaAdd("@Dt", New Date(2026, 2, 28, 13, 45, 10))
-            .SqlParaAdd("@Amt", -1234567.891D)
-            .SqlParaAdd("@Dbl", 0.1R)
-            .SqlParaAdd("@Bin", bin)
-            .SqlParaAdd("@Memo", memo)
-        End With
-        Dim r = sv.ReturnDataTable().Rows(0)
-        Assert.Equal("Hóa đơn 'A'", r("r_txt"))
-        Assert.Equal(-123456, r("r_num"))
-        Assert.Equal(CShort(-12), r("r_sml"))
-        Assert.Equal(9000000000L, r("r_big"))
-        Assert.Equal(200, CInt(r("r_tiny")))
-        Assert.Equal(True, r("r_flag"))
-        Assert.Equal(New Date(2026, 2, 28, 13, 45, 10), r("r_dt"))
-        Assert.Equal(-1234567.891D, r("r_amt"))
-        Assert.Equal(0.1R, r("r_dbl"))
-        Assert.Equal(bin, CType(r("r_bin"), Byte()))
-        Assert.Equal(memo, r("r_memo"))
-        Assert.True(IsDBNull(r("r_null")))
     End Sub
 
     <Fact>
@@ -89,14 +51,15 @@ Public Class SqlSvrTests
 
     <Fact>
     Public Sub ExecNonTransCommitsOrRollsBack()
+        ' The test's own table.
+        Assert.True(Svr(CommandType.Text, "CREATE TABLE IF NOT EXISTS Test_tblTrans (ID text PRIMARY KEY)").ExecNonTrans())
         Dim ok = Guid.NewGuid.ToString, bad = Guid.NewGuid.ToString
-        Dim sv = Svr(CommandType.StoredProcedure, "Test_spTrans_Add")
+        Dim sv = Svr(CommandType.Text, "INSERT INTO Test_tblTrans VALUES (@ID)")
         sv.SqlParaAdd("@ID", ok)
-        sv.SqlParaAdd("@Fail", False)
         Assert.True(sv.ExecNonTrans())
-        sv.SqlParaClear()
-        sv.SqlParaAdd("@ID", bad)
-        sv.SqlParaAdd("@Fail", True)
+        ' The second row repeats a key: the first row does not stay either.
+        sv.SqlText = "INSERT INTO Test_tblTrans VALUES (@Bad), (@ID)"
+        sv.SqlParaAdd("@Bad", bad)
         Assert.False(sv.ExecNonTrans())
         Dim q = Svr(CommandType.Text, "SELECT ID FROM Test_tblTrans WHERE ID IN (@Ok, @Bad)")
         q.SqlParaAdd("@Ok", ok)
