@@ -387,7 +387,7 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
-    ''' <summary>A check box; Properties.Caption is its text, EditValue its checked state.</summary>
+    ''' <summary>A check box; Properties.Caption is its text.</summary>
     Public Class CheckEdit
         Inherits CheckBox
         Public ReadOnly Property Properties As New RepositoryItemCheckEdit
