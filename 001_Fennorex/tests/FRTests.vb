@@ -101,10 +101,18 @@ Public Class FRPreviewTests
     End Sub
 
     <Fact>
-    Public Sub DeclaredSignerIsPrinted()
+    Public Sub DeleteAfterTabbingThroughTheNewRowGoesOnAndTheSignerIsSaved()
         Dim P = Open()
         OnDialog(Of FR_frmFastReportSign)(Sub(d)
-                                                CType(CType(d.Controls.Find("dgcList", True)(0), DataGridView).DataSource, DataTable).Rows.Add(0, "Kế toán", "Lê FRTest")
+                                                Dim G = CType(d.Controls.Find("dgcList", True)(0), DataGridView)
+                                                Dim Key = Sub(name As String, arg As Object) GetType(DataGridView).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(G, {arg})
+                                                G.CurrentCell = G(1, G.Rows.Count - 1)
+                                                For i = 1 To 3
+                                                    Key("ProcessDialogKey", Keys.Tab)
+                                                Next
+                                                G.Rows(0).Selected = True
+                                                Key("ProcessDataGridViewKey", New KeyEventArgs(Keys.Delete))
+                                                CType(G.DataSource, DataTable).Rows.Add(0, "Kế toán", "Lê FRTest")
                                                 CType(d.Controls.Find("btnSave", True)(0), Button).PerformClick()
                                             End Sub)
         Try

@@ -11,7 +11,7 @@ Namespace DevExpress.XtraGrid
         Public ReadOnly Property ViewCollection As New List(Of BaseView)
 
         Public Sub New()
-            AllowUserToAddRows = False
+            MyBase.AllowUserToAddRows = False
             AllowUserToDeleteRows = False
             SelectionMode = DataGridViewSelectionMode.FullRowSelect
             BackgroundColor = SystemColors.Window
@@ -27,15 +27,38 @@ Namespace DevExpress.XtraGrid
             End Set
         End Property
 
-        ''' <summary>
-        ''' Delete skips a row the bound list no longer holds: Mono's grid can keep a row for a blank new row that
-        ''' its list has already dropped, and removing it would reach past the list's end.
-        ''' </summary>
+        ''' <summary>Delete leaves the blank row for adding in place.</summary>
         Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
-            If e.KeyCode = Keys.Delete AndAlso DataSource IsNot Nothing AndAlso
-                SelectedRows.Cast(Of DataGridViewRow).Any(Function(r) Not r.IsNewRow AndAlso r.DataBoundItem Is Nothing) Then Return True
-            Return MyBase.ProcessDataGridViewKey(e)
+            ProcessDataGridViewKey = MyBase.ProcessDataGridViewKey(e)
+            If e.KeyCode = Keys.Delete Then BlankRowAdd()
         End Function
+        ''' <summary>
+        ''' A grid bound to a DataTable that lets users add rows keeps one blank row of the table at its end, and a
+        ''' value typed into it adds the next one. The base grid shows no new row of its own: Mono's (a pending add
+        ''' of the list) ends the program when it is left or when another row is deleted while it is current.
+        ''' </summary>
+        Public Shadows Property AllowUserToAddRows As Boolean
+            Get
+                Return _allowAdd
+            End Get
+            Set(value As Boolean)
+                _allowAdd = value
+                BlankRowAdd()
+            End Set
+        End Property
+        Private _allowAdd As Boolean
+        Private Sub BlankRowAdd()
+            Dim V = TryCast(DataSource, DataTable)?.DefaultView
+            If _allowAdd AndAlso V IsNot Nothing AndAlso (V.Count = 0 OrElse V(V.Count - 1).Row.ItemArray.Any(Function(x) Not IsDBNull(x))) Then V.Table.Rows.Add()
+        End Sub
+        Protected Overrides Sub OnDataBindingComplete(e As DataGridViewBindingCompleteEventArgs)
+            MyBase.OnDataBindingComplete(e)
+            BlankRowAdd()
+        End Sub
+        Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
+            MyBase.OnCellValueChanged(e)
+            BlankRowAdd()
+        End Sub
     End Class
 End Namespace
 
