@@ -42,7 +42,7 @@ Public Class SqlJsx
                 cmd.Parameters.Clear()
             End Using
         Catch ex As Exception
-            If Svr.IsShowEx Then MsgBox(ex.Message, MsgBoxStyle.Critical)
+            If Svr.IsShowEx Then MsgBox(SqlSvr.ExText(ex), MsgBoxStyle.Critical)
             Return New DataTable
         End Try
         Return dt

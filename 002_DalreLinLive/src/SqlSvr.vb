@@ -149,8 +149,13 @@ Public Class SqlSvr
         Return cmd
     End Function
     Friend Sub ExShow(ex As Exception)
-        If Svr.IsShowEx Then MsgBox(ex.Message, MsgBoxStyle.Critical)
+        If Svr.IsShowEx Then MsgBox(ExText(ex), MsgBoxStyle.Critical)
     End Sub
+    ''' <summary>Lời báo của lỗi: với SqlException là lời các lỗi trong Errors (Message của Mono nhắc lại chúng).</summary>
+    Friend Shared Function ExText(ex As Exception) As String
+        Dim SqlEx = TryCast(ex, SqlException)
+        Return If(SqlEx Is Nothing, ex.Message, String.Join(vbCrLf, SqlEx.Errors.Cast(Of SqlError).Select(Function(e) e.Message)))
+    End Function
     ''' <summary>Dòng của khách hàng trong DalreLin.Info.xml, Nothing khi không có.</summary>
     Friend Shared Function InfoRow(customerID As String) As DataRow
         Dim dt = New XmlData().Table1XmlSchema($"{My.Application.Info.DirectoryPath}\DalreLin.Info.xml")
