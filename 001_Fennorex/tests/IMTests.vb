@@ -10,17 +10,21 @@ Public Class IMViewAvgTests
         Return CDec(Scalar("SELECT UnitCost FROM IM_tblVoucherLine WHERE VoucherID = @p0 AND ItemID = @p1", voucherID, itemID))
     End Function
 
+    ''' <summary>The screen of menu IMVA with the login's rights, shown.</summary>
+    Private Shared Function ViewAvgShow() As IM_frmViewAvg
+        Dim MA As New Jx_MenuAllow
+        MA.ParaFR.MenuID = "IMVA"
+        MA.AllowLoad()
+        ViewAvgShow = New IM_frmViewAvg With {.MenuAllow = MA}
+        ViewAvgShow.Show()
+        Application.DoEvents()
+    End Function
     ''' <summary>Runs the screen for branch as a user does; returns its message.</summary>
     Private Shared Function RunAs(branch As String) As String
         SignIn()
         Execute("UPDATE IM_tblVoucherLine SET UnitCost = 0, Amount = 0 WHERE VoucherID IN ('II0001', 'PX0001', 'PX0002')")
         Execute("UPDATE IM_tblVoucher SET IsPosted = false WHERE VoucherDate >= '2026-11-01'")
-        Dim MA As New Jx_MenuAllow
-        MA.ParaFR.MenuID = "IMVA"
-        MA.AllowLoad()
-        Using F As New IM_frmViewAvg With {.MenuAllow = MA}
-            F.Show()
-            Application.DoEvents()
+        Using F = ViewAvgShow()
             F.Jx_PeriodDate1.Date1 = New Date(2026, 11, 1)
             F.Jx_PeriodDate1.Date2 = New Date(2026, 11, 30)
             F.Jx_Branch1.IsCheck = True
@@ -60,12 +64,7 @@ Public Class IMViewAvgTests
     <Fact>
     Public Sub PeriodBoxFollowsTheDatesAndAnyChoiceSetsThem()
         SignIn()
-        Dim MA As New Jx_MenuAllow
-        MA.ParaFR.MenuID = "IMVA"
-        MA.AllowLoad()
-        Using F As New IM_frmViewAvg With {.MenuAllow = MA}
-            F.Show()
-            Application.DoEvents()
+        Using F = ViewAvgShow()
             Dim P = F.Jx_PeriodDate1
             Assert.Equal(Jx_CurrentDate.ToString("yyyyMM"), P.PeriodID)
             ' A choice made with the keyboard moves the selected index only.
