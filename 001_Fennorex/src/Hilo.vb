@@ -136,7 +136,7 @@ Public Class Hilo_Invoice
             ' VAT text is mapped to 0, 5, 8 or 10, with or without "%". Any other value becomes
             ' -1.
             If Tag.Equals("@VatText") Then
-                Dim value = dr.Item(n)
+                Dim value = Libs.Jx_IsNull(dr.Item(n), "")
                 If value = "0" OrElse value = "0%" Then
                     Rs = Rs.Replace(Tag, 0)
                 ElseIf value = "5" OrElse value = "5%" Then
@@ -149,7 +149,7 @@ Public Class Hilo_Invoice
                     Rs = Rs.Replace(Tag, -1)
                 End If
             Else
-                Rs = Rs.Replace(Tag, dr.Item(n))
+                Rs = Rs.Replace(Tag, System.Security.SecurityElement.Escape(Libs.Jx_IsNull(dr.Item(n), "")))
             End If
         Next
 
@@ -230,10 +230,11 @@ Public Class Hilo_Push
                 dk = Replace(dk, Environment.NewLine & "]", "")
                 Dim rjv As New Hilo_InvResult
                 Try
-                    ' If parsing fails, rjv keeps empty Fkey and No.
+                    ' If parsing fails, nothing is saved and False is returned.
                     rjv = JsonConvert.DeserializeObject(Of Hilo_InvResult)(dk)
                 Catch ex As Exception
                     Jx_MsgBox(ex.Message, , Jx_MsgImage.Warning)
+                    Return rVal
                 End Try
                 With InvPub
                     ' The stored key is kept when none is returned, but the invoice number is
@@ -274,8 +275,8 @@ Public Class Hilo_Push
 
         Dim api As New Hilo_Api With {.ApiInfo = ApiInfo}
         rS = api.InvInfoGet(InvPub.VanGuiID)
-        ' An unparsable response throws to the caller here.
-        Dim rjs As Hilo_ApiResult = JsonConvert.DeserializeObject(Of Hilo_ApiResult)(rS)
+        ' An unparsable response throws to the caller here; an empty one (no service) is a failure.
+        Dim rjs As Hilo_ApiResult = If(JsonConvert.DeserializeObject(Of Hilo_ApiResult)(rS), New Hilo_ApiResult With {.Messages = "Hilo: không nhận được dữ liệu."})
         If rjs.Success Then
             Dim dk = rjs.Data.ToString
             dk = Replace(dk, "[" & Environment.NewLine, "")
@@ -285,6 +286,7 @@ Public Class Hilo_Push
                 rjv = JsonConvert.DeserializeObject(Of Hilo_InvResult)(dk)
             Catch ex As Exception
                 Jx_MsgBox(ex.Message, , Jx_MsgImage.Warning)
+                Return rVal
             End Try
             With InvPub
                 ' Unlike publishing, the stored key is overwritten even when it is empty.

@@ -13,13 +13,22 @@ Public Class GATests
 
     <Fact>
     Public Sub InvoiceXmlMapsVatWordsAndProducts()
-        Push()
-        Dim xml = New Hilo_Invoice().XmlInvoice()
-        Assert.Contains("<VATRate>10</VATRate>", xml)
-        Assert.Contains("<AmountInWords>Một triệu chín trăm hai mươi lăm nghìn đồng</AmountInWords>", xml)
-        Assert.Equal(2, Split(xml, "<Product>").Length - 1)
-        Assert.Contains("<ProdName>Sơn chống gỉ</ProdName>", xml)
-        Assert.DoesNotContain("<Products></Products>", xml)
+        SignIn()
+        Execute("UPDATE GA_tblInvoice SET CusName = 'Thép & Sắt <A>', CusEmail = NULL WHERE InvoiceID = 'HD0001'")
+        Try
+            Push()
+            Dim xml = New Hilo_Invoice().XmlInvoice()
+            Assert.Contains("<VATRate>10</VATRate>", xml)
+            Assert.Contains("<AmountInWords>Một triệu chín trăm hai mươi lăm nghìn đồng</AmountInWords>", xml)
+            Assert.Equal(2, Split(xml, "<Product>").Length - 1)
+            Assert.Contains("<ProdName>Sơn chống gỉ</ProdName>", xml)
+            Assert.DoesNotContain("<Products></Products>", xml)
+            Dim inv = XDocument.Parse(xml).Descendants("Invoice").Single
+            Assert.Equal("Thép & Sắt <A>", inv.Element("CusName").Value)
+            Assert.Equal("", inv.Element("CusEmail").Value)
+        Finally
+            Execute("UPDATE GA_tblInvoice SET CusName = 'Công ty Thép Miền Bắc', CusEmail = 'ketoan@thepmienbac.example' WHERE InvoiceID = 'HD0001'")
+        End Try
     End Sub
 
     <Fact>
@@ -71,6 +80,16 @@ Public Class GATests
         Dim msg = MsgAnswer()
         Assert.False(P.InvGet())
         Assert.Equal("Không tìm thấy hóa đơn có Fkey khong-co.", msg())
+        ' A service that cannot be reached.
+        Execute("UPDATE GA_tblInvApi SET UrlWS = 'http://127.0.0.1:1/'")
+        Try
+            P = Push()
+            msg = MsgAnswer()
+            Assert.False(P.InvGet())
+            Assert.StartsWith("Hilo: ", msg())
+        Finally
+            Execute("UPDATE GA_tblInvApi SET UrlWS = 'http://127.0.0.1:14380/'")
+        End Try
     End Sub
 
     <Fact>
