@@ -22,9 +22,7 @@ Public Class Jx_MsgShow
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         Select Case ButtonStyle
-            Case DialogResult.Yes
-            Case DialogResult.No
-            Case DialogResult.Retry
+            Case DialogResult.Yes, DialogResult.No, DialogResult.Retry
                 Me.DialogResult = System.Windows.Forms.DialogResult.Yes
                 Exit Sub
         End Select
@@ -34,9 +32,7 @@ Public Class Jx_MsgShow
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         Select Case ButtonStyle
-            Case DialogResult.Yes
-            Case DialogResult.No
-            Case DialogResult.Retry
+            Case DialogResult.Yes, DialogResult.No, DialogResult.Retry
                 Me.DialogResult = System.Windows.Forms.DialogResult.No
                 Exit Sub
         End Select

@@ -132,12 +132,15 @@ End Class
 
 Public Class MsgBoxTests
     ''' <summary>Presses key on the next message box; Abort when the key left it open.</summary>
-    Private Shared Function Press(key As Keys, style As MsgBoxStyle, button As Jx_MsgButton) As DialogResult
+    Private Shared Function Press(key As Keys, style As MsgBoxStyle, button As Jx_MsgButton, Optional buttonStyle As DialogResult = DialogResult.None) As DialogResult
         OnDialog(Of Jx_MsgShow)(Sub(f)
                                     GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(key)})
                                     If f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Abort
                                 End Sub)
-        Return Jx_MsgBox("?", style, Jx_MsgImage.Question, button)
+        If buttonStyle = DialogResult.None Then Return Jx_MsgBox("?", style, Jx_MsgImage.Question, button)
+        Using F As New Jx_MsgShow With {.Msg = "?", .ButtonStyle = buttonStyle}
+            Return F.ShowDialog()
+        End Using
     End Function
 
     <Fact>
@@ -148,5 +151,9 @@ Public Class MsgBoxTests
         Assert.Equal(DialogResult.Abort, Press(Keys.Enter, MsgBoxStyle.Critical, Jx_MsgButton.CancelOnly))
         Assert.Equal(DialogResult.Yes, Press(Keys.Enter, MsgBoxStyle.YesNo, Jx_MsgButton.OKCancel))
         Assert.Equal(DialogResult.No, Press(Keys.Escape, MsgBoxStyle.YesNo, Jx_MsgButton.OKCancel))
+        For Each asked In {DialogResult.Yes, DialogResult.No}
+            Assert.Equal(DialogResult.Yes, Press(Keys.Enter, MsgBoxStyle.YesNo, Jx_MsgButton.OKCancel, asked))
+            Assert.Equal(DialogResult.No, Press(Keys.Escape, MsgBoxStyle.YesNo, Jx_MsgButton.OKCancel, asked))
+        Next
     End Sub
 End Class
