@@ -37,7 +37,7 @@ Public Class Jx_ExcelImport
         Try
             Dim procs() As Process = System.Diagnostics.Process.GetProcesses
             For i As Integer = 0 To procs.Length - 1
-                If procs(i).ProcessName.ToLower.Contains("excel") Then procs(i).Kill()
+                If procs(i).ProcessName.ToLower.Equals("excel") Then procs(i).Kill()
             Next
         Catch ex As Exception
             xRet = False
@@ -86,7 +86,7 @@ Public Class Jx_ExcelImport
 
             Alto.Start()
         Catch ex As Exception
-            Application.Exit()
+            Me.Invoke(Sub() Jx_MsgBox("Không tải được file mẫu: " & ex.Message))
         End Try
     End Sub
 

@@ -95,12 +95,22 @@ Public Class EMTests
         Assert.Equal(777D, CDec(Reading("XT01")))
     End Sub
     <Fact>
-    Public Sub UnreadableExcelFileIsReported()
+    Public Sub FailedDownloadAndUnreadableExcelFileAreReported()
         SignIn()
         Dim Bad = Path.Combine(Path.GetTempPath, "EM_not_excel.xlsx")
         File.WriteAllText(Bad, "không phải Excel")
         Using X As New Jx_ExcelImport With {.ExcelHash = "EM007", .Sheets = New List(Of String) From {"EM_tmpHourOdo"}}
             X.Show()
+            Dim Link = Jx_Svr.Svr.WebLink
+            Jx_Svr.Svr.WebLink = Link & "khong-co/"
+            Dim failed = MsgAnswer()
+            X.btnExcel2.PerformClick()
+            Dim t = Now
+            While failed() Is Nothing AndAlso (Now - t).TotalSeconds < 10
+                Application.DoEvents()
+            End While
+            Jx_Svr.Svr.WebLink = Link
+            Assert.StartsWith("Không tải được file mẫu: ", failed())
             X.txtFile.Text = Bad
             X.Jx_ActionBar1.SaveEnable = True
             Dim msg = MsgAnswer()
