@@ -260,8 +260,8 @@ Public Class FR_frmPreview : Inherits Jx_Form
             Case "Zpl" : LO.Notes = $"Export to Zpl: {ParaFR.RptListID} - {ParaFR.RptRowID}"
             Case "Ppml" : LO.Notes = $"Export to PPML: {ParaFR.RptListID} - {ParaFR.RptRowID}"
             Case "PS" : LO.Notes = $"Export to PostScrips: {ParaFR.RptListID} - {ParaFR.RptRowID}"
-            Case "btnExcelPivot" : LO.Notes = "Export to ExcelPivot"
-            Case "btnExcelSheet" : LO.Notes = "Export to Excel Data Sheet"
+            Case "btnPivot1" : LO.Notes = "Export to ExcelPivot"
+            Case "btnPivot2" : LO.Notes = "Export to Excel Data Sheet"
         End Select
         ' Names not listed above set no note, and this check then skips logging for them.
         If LO.Notes.Equals("") Then Exit Sub
