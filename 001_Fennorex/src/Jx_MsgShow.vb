@@ -80,7 +80,7 @@ Public Class Jx_MsgShow
                 Me.picLogo.Image = Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "Dalrelin3.png"))
         End Select
 
-        Select Case Me._Button
+        Select Case Button
             Case Jx_MsgButton.OKOnly
                 btnCancel.Visible = False
                 ' With Cancel hidden, OK takes its lower slot.
