@@ -1,4 +1,4 @@
-''' <summary>#6: the email sender screen, the notifications panel, the online users panel.</summary>
+''' <summary>The email sender screen, the notifications panel, the online users panel.</summary>
 Public Class ADEmailTests
     Private Shared Function Refusal(F As AD_frmEmailSender, name As String, addr As String, pass1 As String, pass2 As String) As String
         F.txtEmailSender.Text = name

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.IO.Compression
 
-''' <summary>#7: hour/odometer readings and the Excel import.</summary>
+''' <summary>Hour/odometer readings and the Excel import.</summary>
 Public Class EMTests
     Private Shared ReadOnly Day As New Date(2026, 12, 1)
 

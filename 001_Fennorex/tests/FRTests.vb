@@ -1,7 +1,7 @@
 Imports System.IO
 Imports FastReport.Preview
 
-''' <summary>#8: the report preview opened by a screen's Xem/In, its toolbar and dialogs.</summary>
+''' <summary>The report preview opened by a screen's Xem/In, its toolbar and dialogs.</summary>
 Public Class FRPreviewTests
     Implements IDisposable
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,4 +1,4 @@
-''' <summary>#11: e-invoice publishing through the provider's API (the web services stand-in).</summary>
+''' <summary>E-invoice publishing through the provider's API (the web services stand-in).</summary>
 Public Class GATests
     Private Shared Function Push() As Hilo_Push
         SignIn()

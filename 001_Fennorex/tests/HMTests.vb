@@ -1,4 +1,4 @@
-''' <summary>#9: the HR month-end flow, its period and lock dialogs and its steps.</summary>
+''' <summary>The HR month-end flow, its period and lock dialogs and its steps.</summary>
 Public Class HMTests
     Implements IDisposable
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,4 +1,4 @@
-''' <summary>#10: average-cost run (IM_frmViewAvg), inventory setup (IM_clsSetup), object lookup (slkTemp).</summary>
+''' <summary>Average-cost run (IM_frmViewAvg), inventory setup (IM_clsSetup), object lookup (slkTemp).</summary>
 Public Class IMViewAvgTests
     Implements IDisposable
     Public Sub Dispose() Implements IDisposable.Dispose

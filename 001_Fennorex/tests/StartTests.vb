@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>#5: the start, the main window's menu, Jx_MenuMdi, the connection list, the message box.</summary>
+''' <summary>The start, the main window's menu, Jx_MenuMdi, the connection list, the message box.</summary>
 Public Class StartTests
     Implements IDisposable
     Public Sub Dispose() Implements IDisposable.Dispose
