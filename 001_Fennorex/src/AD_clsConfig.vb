@@ -206,7 +206,7 @@ Public Class AD_clsConfig
         Return rs
     End Function
     Public Function IsUpdate() As Boolean
-        Dim xdt As New DataTable
+        Dim xdt As DataTable
         With Jx_Common.Jx_Svr
             ' Points the shared server object at this CustomerID before the query, and leaves it
             ' set that way for later callers.

@@ -22,12 +22,12 @@ Public Class AD_frmEmailSender
 
         ' txtEmailAddr forces lower case, so this case-sensitive match still accepts typed
         ' capitals.
-        If txtEmailAddr.Text.ToString.Contains("@gmail.com") = False Then
+        If txtEmailAddr.Text.Contains("@gmail.com") = False Then
             Jx_ErrorMsgSet(txtEmailAddr, "Phần mềm chỉ hỗ trợ gửi Email qua tài khoản Gmail")
             Exit Function
         End If
         ' MaxLength is 16, so this only rejects shorter input, e.g. 15 characters.
-        If txtEmailText1.Text.ToString.Length <> 16 Then
+        If txtEmailText1.Text.Length <> 16 Then
             Jx_ErrorMsgSet(txtEmailText1, "Mật khẩu ứng dụng của Gmail phải đúng 16 ký tự.")
             Exit Function
         End If

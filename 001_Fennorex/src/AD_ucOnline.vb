@@ -59,8 +59,7 @@ Public Class AD_ucOnline
 
         Dim alPars As New List(Of SqlClient.SqlParameter)
         alPars.Add(New SqlClient.SqlParameter("@CustomerID", Jx_Svr.CustomerID))
-        Dim dt As DataTable = sql.JsxReturnDataTable(alPars, "DalreLin_User_Get")
-        Return dt
+        Return sql.JsxReturnDataTable(alPars, "DalreLin_User_Get")
     End Function
 
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles Me.Load

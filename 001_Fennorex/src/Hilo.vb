@@ -47,8 +47,7 @@ Public Class Hilo_Api
         ' Settings are read from ApiInfo only on the first call of this instance, so ApiInfo must
         ' be set before any request is made.
         If Api_Uri.Equals("") Then ApiGet()
-        Dim client = New RestClient()
-        client = New RestClient(Api_Uri)
+        Dim client = New RestClient(Api_Uri)
         Dim request = New RestRequest(action)
         Dim response As RestResponse
         With request
@@ -109,11 +108,8 @@ End Class
 Public Class Hilo_Invoice
     Private Property XmlFile As String = String.Format("{0}\Pattern\Hilo_Inv.xml", My.Application.Info.DirectoryPath)
     Public Function XmlInvoice() As String
-        Dim x As New SV.XmlData
-        Dim sql As SqlSvr
         Dim dt As DataTable
-        sql = Jx_Svr
-        With sql
+        With Jx_Svr
             .SqlCmdType = System.Data.CommandType.Text
             .SqlText = String.Format("SELECT * FROM [z{0}_GA_tmpInvPub1]", Jx_OutputName)
             .SqlParaClear()
@@ -161,10 +157,8 @@ Public Class Hilo_Invoice
 
     Private Function XmlItem() As String
         Dim x As New SV.XmlData
-        Dim sql As SqlSvr
         Dim dt As DataTable
-        sql = Jx_Svr
-        With sql
+        With Jx_Svr
             .SqlCmdType = System.Data.CommandType.Text
             ' Items keep iRow order. VAT amount and rate are fixed at 0, and Total equals Amount.
             .SqlText = String.Format("SELECT ItemText AS ProdName, Remark, UnitText AS ProdUnit, 
@@ -177,8 +171,7 @@ Public Class Hilo_Invoice
             dt = .ReturnDataTable()
         End With
 
-        Dim Xml As String = x.Table2Xml(dt, "Product", "Products")
-        Return Xml
+        Return x.Table2Xml(dt, "Product", "Products")
     End Function
 
 End Class
@@ -259,7 +252,7 @@ Public Class Hilo_Push
         Dim xml As New Hilo_Invoice
         Dim data As New Hilo_Data With {.Pattern = InvForm, .Serial = InvSeri, .XmlData = xml.XmlInvoice}
         Dim fdata = JsonConvert.SerializeObject(data)
-        Dim rJson As String = fdata.ToString
+        Dim rJson As String = fdata
         ' These are the two-character JSON escapes inside XmlData. Combined sequences go first so
         ' that no stray parts are left.
         rJson = Replace(rJson, "\r\n\t", "")

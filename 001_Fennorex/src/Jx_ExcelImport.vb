@@ -64,10 +64,6 @@ Public Class Jx_ExcelImport
         If ExcelLink.Equals("") Then Exit Sub
         Application.DoEvents()
 
-        Dim Alto As New AltoHttp.HttpDownloader(ExcelLink, ExcelPath)
-        AddHandler Alto.ProgressChanged, AddressOf AltoProgress
-        AddHandler Alto.DownloadCompleted, AddressOf AltoComplete
-
         Dim thr As New System.Threading.Thread(Sub()
                                                    AltoDownload()
                                                End Sub)

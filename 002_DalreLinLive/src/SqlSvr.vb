@@ -136,8 +136,7 @@ Public Class SqlSvr
     End Function
     Private Function PivotPut(ws As ClosedXML.Excel.IXLWorksheet, dt As DataTable, title As String) As ClosedXML.Excel.IXLTable
         ws.Cell(1, 1).Value = title
-        Dim tb = ws.Cell(3, 1).InsertTable(dt, "Data", True)
-        Return tb
+        Return ws.Cell(3, 1).InsertTable(dt, "Data", True)
     End Function
 #End Region
 #Region " Function support "
