@@ -99,10 +99,10 @@ Public Class Hilo_Api
         Dim rid As String = Guid.NewGuid.ToString("N").ToLower()
         ' The header is Base64 of "user:pass:rid". For example, user "a" and pass "b" give 36
         ' characters, which encode to 48 Base64 characters.
-        Dim chuoi As String = String.Format("{0}:{1}:{2}", Api_User, Api_Pass, rid)
+        Dim credentials As String = String.Format("{0}:{1}:{2}", Api_User, Api_Pass, rid)
         ' Encoding.Default is the system ANSI code page, so non-ASCII credentials depend on the
         ' machine.
-        Return Convert.ToBase64String(Encoding.Default.GetBytes(chuoi))
+        Return Convert.ToBase64String(Encoding.Default.GetBytes(credentials))
     End Function
 End Class
 Public Class Hilo_Invoice
